@@ -11,4 +11,4 @@ if [ -z "${DISPLAY:-}" ]; then
   sleep 1
 fi
 runner="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
-mono "$runner" tests/bin/Debug/Tests.dll "$@"
+mono "$runner" tests/bin/Debug/Tests.dll -parallel none "$@"

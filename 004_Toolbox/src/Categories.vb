@@ -287,7 +287,7 @@ Public Class Categories
 	Public Function Remove(ByVal key As Integer) As Boolean
 		If mList0.ContainsKey(key) Then
 			Dim ls = mObjects(key)
-			For Each pv In ls
+			For Each pv As CategoriesTag In ls
 				' Edits pv.Keys directly because pv.Remove would call NamesValue_Remove and alter
 				' ls during this loop.
 				If pv.Keys.Contains(key) Then
@@ -380,7 +380,7 @@ Public Class Categories
 		Return vls
 	End Function
 	Public Shared Function Edit(ByVal sNames As Categories, ByVal Title As String, Optional ByVal descxs As List(Of String) = Nothing, Optional ByVal ParentForm As Form = Nothing) As Boolean
-		Dim itxm As New CategoryEditorForm With {.Owner = ParentForm, .Text = StringTable.GetString12() + sNames.Title}
+		Dim itxm As New frmEditCategories With {.Owner = ParentForm, .Text = StringTable.GetString12() + sNames.Title}
 		' The dialog edits a clone, and the original changes only when the result is OK. Any other
 		' result returns False.
 		Dim ni = sNames.Clone()
@@ -391,7 +391,7 @@ Public Class Categories
 		End If
 	End Function
 	Public Shared Function Edit(ByVal sNamesValue As CategoriesTag, ByVal Title As String, Optional ByVal ParentForm As Form = Nothing, Optional EnableAddorDelete As Boolean = False, Optional EnableEdit As Boolean = False, Optional ByVal descxs As List(Of String) = Nothing) As Boolean
-		Dim itxm As New CategoryEditorForm
+		Dim itxm As New frmEditCategories
 		If Title = StringTable.GetString00() Then
 			Title = StringTable.GetString12() + sNamesValue.Parent.Title
 		End If

@@ -97,7 +97,7 @@ Friend Class frmEditCategories
         Me.DataGridView1.Sort(Me.dcolName, System.ComponentModel.ListSortDirection.Ascending)
     End Sub
     Private Sub settorow(row As DataGridViewRow, key As Integer)
-        Dim name As String = mNames.Item(key)
+        Dim name As String = mNames(key)
         Dim desc As String = mNames.Description(key)
 
         row.Cells(Me.dcolKey.Index).Value = key
@@ -158,7 +158,7 @@ Friend Class frmEditCategories
     Private Sub cmdAdd_Click(sender As System.Object, e As System.EventArgs) Handles cmdAdd.Click
 
         Dim key As Double = mNames.Add  'add item into names collection list
-        Dim name As String = mNames.Item(CInt(key))
+        Dim name As String = mNames(CInt(key))
         Dim lvitem As DataGridViewRow = Nothing
         Try
             ' With no selection this throws, lvitem stays Nothing, and the row is appended at the
@@ -252,9 +252,9 @@ Friend Class frmEditCategories
                     ' The setter throws on a duplicate or empty name. The cell is then reset to
                     ' the stored name, which raises this event again with a value that is
                     ' accepted.
-                    mNames.Item(key) = name
+                    mNames(key) = name
                 Catch ex As Exception
-                    dgcell.Value = mNames.Item(key)
+                    dgcell.Value = mNames(key)
                     MessageBox.Show("Duplicate or empty entry is not allowed", My.Application.Info.ProductName)
                     dgcell.Selected = True
                 End Try

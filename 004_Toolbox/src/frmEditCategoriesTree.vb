@@ -1,4 +1,8 @@
 Public Class frmEditCategoriesTree
+    ''' <summary>
+    ''' The data format under which a dragged TreeNode travels.
+    ''' </summary>
+    Public Const CategoryTagNodeKey As String = "System.Windows.Forms.TreeNode"
     Private mCollection As Object
     Private mCategories As Categories
     Private mCategoriesClone As Categories
@@ -79,7 +83,7 @@ Public Class frmEditCategoriesTree
             ' The clone's key is reused so keys stay stable. Categories are added in tree order,
             ' which is how reordering is saved. Only top-level nodes are read as categories and
             ' only their direct children as assignments.
-            mCategories.CloneAdd(N.Text, D, Key)
+            mCategories.CloneAdd(N.Text, D, Key, Nothing, Nothing)
             For Each N2 As TreeNode In N.Nodes
                 Dim CatList As CategoriesTag = Categories.GetCategoriesTag(N2.Tag)
                 CatList.Add(Key)

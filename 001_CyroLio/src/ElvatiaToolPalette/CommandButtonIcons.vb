@@ -57,6 +57,7 @@ Namespace ElvatiaToolPalette
         ''' </summary>
         Public Shared Sub Reload()
             m_IconDic = New Dictionary(Of String, Image)
+            m_IconDic.Add(Main1.msEmpty, Nothing)
             m_IconSmall = New Dictionary(Of Integer, Image)
             m_IconIcon24 = New Dictionary(Of Integer, Image)
             m_IconIcon32 = New Dictionary(Of Integer, Image)

@@ -1,5 +1,5 @@
 Imports System.Drawing
-Imports CyroLio.Toolbox
+Imports Toolbox
 Imports App.Strings
 
 

@@ -7,6 +7,25 @@ Namespace ElvatiaToolPalette
 Public Class Main1
 
     ''' <summary>
+    ''' The empty text: no icon path, no style name.
+    ''' </summary>
+    Public Const msEmpty As String = ""
+    ''' <summary>
+    ''' The icon folder under the data folder, where imported images are saved.
+    ''' </summary>
+    Public Shared msIcoCustomFiles As String = StringTable.DecodedString182()
+    ''' <summary>
+    ''' Property names that IsUnspecifiedValue of cmdInsertHatch and cmdSetUpProps tell apart.
+    ''' </summary>
+    Public Shared msPropAngle As String = NameOf(cmdInsertHatch.Angle)
+    Public Shared msPropScale As String = NameOf(cmdInsertHatch.Scale)
+    Public Shared msPropSpacing As String = NameOf(cmdInsertHatch.Spacing)
+    Public Shared msPropPenwidth As String = NameOf(cmdInsertHatch.PenWidth)
+    Public Shared msPropDbl As String = NameOf(cmdInsertHatch.Offset)
+    Public Shared msPropLineweight As String = NameOf(cmdSetUpProps.LineWeight)
+    Public Shared msPropLinetypeScale As String = NameOf(cmdSetUpProps.LinetypeScale)
+
+    ''' <summary>
     ''' Loaded lazily on first access and then cached for the lifetime of the process.
     ''' </summary>
     Private Shared mydata As CustomContentFolder

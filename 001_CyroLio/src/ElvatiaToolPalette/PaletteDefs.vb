@@ -442,7 +442,8 @@ Namespace ElvatiaToolPalette
                         ' palette imported first.
                         If _palette.PalDefKey <> Nothing Then
                             Import_Palettes_Partial(_palette.PalDefKey)
-                            Palette_temp = New PaletteRef(_palette.Name, Me(_palette.PalDefKey), _palette.Key)
+                            Palette_temp = If(Me.Contains(_palette.Key), Me(_palette.Key), New PaletteRef(_palette.Name, Me(_palette.PalDefKey), _palette.Key))
+                            For Each CommandDef_temp As CommandDef In Palette_temp.AllCommands() : dicCommandDefs(CommandDef_temp.Key) = CommandDef_temp : Next
 
                         Else
 

@@ -339,14 +339,14 @@ Namespace ElvatiaToolPalette
         Public Class SumOfCommandDefs
 
 #Region "Summary Properies"
-            Private mCommands As Dictionary(Of String, PaletteDefs.CommandDef)
+            Private mCommands As Dictionary(Of String, CommandDef)
 
-            Dim mMacroComList As List(Of PaletteDefs.CommandDef)
-            Dim mUnknownComList As List(Of PaletteDefs.CommandDef)
-            Dim mLightComList As List(Of PaletteDefs.CommandDef)
-            Dim mToolComList As List(Of PaletteDefs.CommandDef)
+            Dim mMacroComList As List(Of CommandDef)
+            Dim mUnknownComList As List(Of CommandDef)
+            Dim mLightComList As List(Of CommandDef)
+            Dim mToolComList As List(Of CommandDef)
 
-            Dim mIconList As List(Of PaletteDefs.CommandDef)
+            Dim mIconList As List(Of CommandDef)
 
             Private mSums As SummaryCounters
 
@@ -358,7 +358,7 @@ Namespace ElvatiaToolPalette
 
 #Region "Constructors"
             Sub New(ByVal PalDefs As PaletteDefs)
-                mCommands = New Dictionary(Of String, PaletteDefs.CommandDef)
+                mCommands = New Dictionary(Of String, CommandDef)
 
                 For Each CmdDef As CommandDef In PalDefs.Commands
 
@@ -374,7 +374,7 @@ Namespace ElvatiaToolPalette
                 mCommands = cmdDefs
             End Sub
             Sub New(ByVal paldefs As List(Of PaletteDef))
-                mCommands = New Dictionary(Of String, PaletteDefs.CommandDef)
+                mCommands = New Dictionary(Of String, CommandDef)
                 For Each PalDef As PaletteDef In paldefs
                     ' Commands that appear only on the test palette are not counted.
                     If PalDef.Name <> StringTable.DecodedString376() Then
@@ -410,10 +410,10 @@ Namespace ElvatiaToolPalette
                 End If
             End Function
             Private Sub CollectCmdListByType()
-                mMacroComList = New List(Of PaletteDefs.CommandDef)
-                mUnknownComList = New List(Of PaletteDefs.CommandDef)
-                mLightComList = New List(Of PaletteDefs.CommandDef)
-                mToolComList = New List(Of PaletteDefs.CommandDef)
+                mMacroComList = New List(Of CommandDef)
+                mUnknownComList = New List(Of CommandDef)
+                mLightComList = New List(Of CommandDef)
+                mToolComList = New List(Of CommandDef)
 
                 For Each CmdDef As CommandDef In mCommands.Values
 
@@ -432,7 +432,7 @@ Namespace ElvatiaToolPalette
             End Sub
 
             Private Sub CollectCmdListAlt()
-                mIconList = New List(Of PaletteDefs.CommandDef)
+                mIconList = New List(Of CommandDef)
                 ' One representative command for each distinct macro name, filled by
                 ' CountMacroNames.
                 mIconList = mSums._templateCommandList
@@ -485,7 +485,7 @@ Namespace ElvatiaToolPalette
                     AddCaption(Me.mIconList, StringTable.DecodedString382(), 0)
 
                     '========= Assemble a complete list of all of the items lacking a palette
-                    Dim PalCommands As List(Of PaletteDefs.CommandDef) = t.AllCommands(False)
+                    Dim PalCommands As List(Of CommandDef) = t.AllCommands(False)
 
                     AddNavLinks(PalCommands, pals)
 
@@ -503,7 +503,7 @@ Namespace ElvatiaToolPalette
 
                     t.AddLabel(CoreproCaption, -1)
 
-                    For Each cmddef As PaletteDefs.CommandDef In _cmdlist
+                    For Each cmddef As CommandDef In _cmdlist
 
                         If icount > 0 AndAlso itotal = icount Then
                             Exit For
@@ -647,8 +647,8 @@ Namespace ElvatiaToolPalette
                 Public _lightDataCount As Integer
                 Public _toolDataCount As Integer
                 Public _macroNameCounts As Dictionary(Of String, Integer)
-                Public _suspectCommands As List(Of PaletteDefs.CommandDef)
-                Public _templateCommandList As List(Of PaletteDefs.CommandDef)
+                Public _suspectCommands As List(Of CommandDef)
+                Public _templateCommandList As List(Of CommandDef)
 
                 Public Sub InitCounters()
                     _hatchTypeCounts = New Dictionary(Of String, Integer)
@@ -656,8 +656,8 @@ Namespace ElvatiaToolPalette
                     _gradientNameCounts = New Dictionary(Of String, Integer)
                     _macroNameCounts = New Dictionary(Of String, Integer)
 
-                    _suspectCommands = New List(Of PaletteDefs.CommandDef)
-                    _templateCommandList = New List(Of PaletteDefs.CommandDef)
+                    _suspectCommands = New List(Of CommandDef)
+                    _templateCommandList = New List(Of CommandDef)
 
                 End Sub
 

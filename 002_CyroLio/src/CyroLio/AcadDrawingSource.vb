@@ -262,7 +262,7 @@ Public Class AcadDrawingSource
     Public Shared Function GetCurrentDrawing() As AcadDrawingSource
         If ThisDatabase() Is Nothing Then Return Nothing
 
-        If Commons1.ThisDocument.IsNamedDrawing Then
+        If JTBW_AutoCAD.Commons1.ThisDocument.IsNamedDrawing Then
             ' A named drawing goes through the cache under its file name.
             Return GetDrawing(ThisFileName(Nothing))
         Else

@@ -32,7 +32,7 @@ Namespace CyroLio
             Toolbox.Commons1.Activate(Ln.Init_All_act)
             JTBW_AutoCAD.Commons2.Activate(Ln.Init_All_act)
             ' Trial is counted in days with a limit of 30, so a trial runs for 30 days.
-            License = l.NewLicense(New FENROTOR_World.LicenseOptions With {.AppPath = My.Application.Info.DirectoryPath, .iCode = Ln.Init_All_2, .SpecialKey = Ln.Init_All_3, .ProductName = GetAssemblyInfo.ProductName, .ProductVersion = GetAssemblyInfo.Version, .AcadAppCOM = Autodesk.AutoCAD.ApplicationServices.Application.AcadApplication, .TrialMode = l.TrialMode.Days, .TrialLimit = 30}, Ln.Init_All_act)
+            License = l.NewLicense(New FENROTOR_World.LicenseOptions With {.AppPath = Global.My.Application.Info.DirectoryPath, .iCode = Ln.Init_All_2, .SpecialKey = Ln.Init_All_3, .ProductName = GetAssemblyInfo.ProductName, .ProductVersion = GetAssemblyInfo.Version, .AcadAppCOM = Autodesk.AutoCAD.ApplicationServices.Application.AcadApplication, .TrialMode = l.TrialMode.Days, .TrialLimit = 30}, Ln.Init_All_act)
 
             ' Lets Toolbox progress bars that have no parent window appear as modeless dialogs of
             ' the host.

@@ -110,7 +110,7 @@ Public Class frmSetupProps
         Catch
             ScaleBox.Text = Constants.cItemNotSet
         End Try
-        If ScaleBox.Text = Global.Strings.StringTable.GetString220() Then
+        If ScaleBox.Text = PaletteEditing.StringTable.GetString220() Then
             ScaleBox.Text = Constants.cItemNotSet
             Exit Sub
         End If

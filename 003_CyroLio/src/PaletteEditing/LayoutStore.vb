@@ -27,14 +27,14 @@ Friend Class LayoutStore
     ''' on a form. Controls with equal names on different forms keep separate widths.
     ''' </summary>
     Public Shared Sub RestoreControlWidth(ByVal control As Control)
-        Dim key As String = control.FindForm.Name & Strings.StringTable.GetString28 & control.Name
+        Dim key As String = control.FindForm.Name & StringTable.GetString28 & control.Name
         If Values().ContainsKey(key) Then
             control.Width = Values()(key)
         End If
     End Sub
 
     Public Shared Sub SaveControlWidth(ByVal control As Control)
-        Dim key As String = control.FindForm.Name & Strings.StringTable.GetString28 & control.Name
+        Dim key As String = control.FindForm.Name & StringTable.GetString28 & control.Name
         Values()(key) = control.Width
     End Sub
     Public Shared Sub RestoreColumnWidths(ByVal grid As DataGridView)
@@ -52,7 +52,7 @@ Friend Class LayoutStore
     ''' </summary>
     Private Shared Function GetColumnKey(ByVal column As DataGridViewColumn) As Object
         Dim text As String = column.HeaderText
-        Dim pos As Integer = text.IndexOf(Strings.StringTable.GetString29)
+        Dim pos As Integer = text.IndexOf(StringTable.GetString29)
         If pos > 0 Then
             text = text.Substring(0, pos).Trim
         End If
@@ -133,7 +133,7 @@ Friend Class LayoutStore
         Return result
     End Function
     Public Shared Function ShowUnavailableMessage(ByVal palettes As List(Of PaletteRef), Optional ByVal owner As Form = Nothing) As DialogResult
-        MessageBoxX.Show(Strings.StringTable.GetString30, False, True, False)
+        MessageBoxX.Show(StringTable.GetString30, False, True, False)
         Return DialogResult.Cancel
     End Function
     ''' <summary>
@@ -148,7 +148,7 @@ Friend Class LayoutStore
             refLists.Add(refList)
         Next
         Dim editor As New PaletteEditorForm
-        editor.LoadPalette(refLists, False, False, Nothing, False, True, Strings.StringTable.GetString31 & palette.Name, True)
+        editor.LoadPalette(refLists, False, False, Nothing, False, True, StringTable.GetString31 & palette.Name, True)
         Dim result As DialogResult
         If owner Is Nothing Then
             result = Autodesk.AutoCAD.ApplicationServices.Application.ShowModalDialog(editor)
@@ -270,7 +270,7 @@ Friend Class LayoutStore
             End If
             Return row
         Catch ex As Exception
-            MessageBoxX.Show(Strings.StringTable.GetString32 & ex.Message, False, True, False)
+            MessageBoxX.Show(StringTable.GetString32 & ex.Message, False, True, False)
             Return Nothing
         End Try
     End Function

@@ -194,12 +194,12 @@ Friend Class PaletteEditorForm
                 Dim t1s = kvp.Value
 
                 ' Despite its name, showProperty = True means the column is left out. In the
-                ' full-row-select view, every property from MenuToolTip upward except
-                ' MenuImageIndex is hidden.
+                ' full-row-select view, every property from ToolTipText upward except
+                ' Icon is hidden.
                 Dim showProperty As Boolean = False
                 If DataGrid.SelectionMode = DataGridViewSelectionMode.FullRowSelect Then
-                    If Not t1 = CommandRef.CmdDefPropName.MenuImageIndex Then
-                        showProperty = t1 >= CommandRef.CmdDefPropName.MenuToolTip
+                    If Not t1 = CommandRef.CmdDefPropName.Icon Then
+                        showProperty = t1 >= CommandRef.CmdDefPropName.ToolTipText
                     End If
                 End If
 
@@ -250,8 +250,8 @@ Friend Class PaletteEditorForm
         End If
 
         Dim tCol As DataGridViewColumn
-        If t0 = CommandRef.CmdDefPropName.MenuImageIndex Then
-            ' Only the last MenuImageIndex column is kept in btnInsertBrowse.
+        If t0 = CommandRef.CmdDefPropName.Icon Then
+            ' Only the last Icon column is kept in btnInsertBrowse.
             ' HookSpreadSheetEvents styles it, so at least one such column must exist before that
             ' call.
             btnInsertBrowse = New DataGridViewButtonColumn
@@ -471,13 +471,11 @@ Friend Class PaletteEditorForm
 
         Dim t1 As CommandRef.CmdDefPropName = xCmdDefProp
         Select Case t1
-            Case CommandRef.CmdDefPropName.ParentName
-
             Case CommandRef.CmdDefPropName.Name
                 tCel.Value = xCommandRef.Name
             Case CommandRef.CmdDefPropName.Description
                 tCel.Value = xCommandRef.Description
-            Case CommandRef.CmdDefPropName.MenuToolTip
+            Case CommandRef.CmdDefPropName.ToolTipText
                 tCel.Value = xCommandRef.ToolTipText
             Case CommandRef.CmdDefPropName.Category
                 If xCommandRef.Category IsNot Nothing Then
@@ -485,10 +483,10 @@ Friend Class PaletteEditorForm
                     ' The CategoriesTag object is kept in the cell Tag next to its display value.
                     tCel.Tag = xCommandRef.Category
                 End If
-            Case CommandRef.CmdDefPropName.MenuImageIndex
+            Case CommandRef.CmdDefPropName.Icon
                 tCel.Value = xCommandRef.IconIndex
                 tCel.ToolTipText = CStr(CommandButtonIcons.GetIconPath(xCommandRef.IconIndex))
-            Case CommandRef.CmdDefPropName.JumpToPaletteCode
+            Case CommandRef.CmdDefPropName.JumpToPalette
                 tCel.Value = xCommandRef.JumpToPaletteCode
             Case CommandRef.CmdDefPropName.LayersOn
                 tCel.Value = xCommandRef.LayersOn
@@ -517,7 +515,7 @@ Friend Class PaletteEditorForm
             Case CommandRef.CmdDefPropName.SetVariables
                 tCel.Value = xCommandRef.SetVariables
 
-            Case CommandRef.CmdDefPropName.TemplateDrawing
+            Case CommandRef.CmdDefPropName.TemplateDwgs
 
                 If Not xCommandRef.TemplateDrawings Is Nothing Then
 
@@ -704,7 +702,7 @@ Friend Class PaletteEditorForm
                         Case CommandRef.CmdDefPropName.Description
                             tCmdRef.Description = tRefCellValue
 
-                        Case CommandRef.CmdDefPropName.MenuToolTip
+                        Case CommandRef.CmdDefPropName.ToolTipText
                             tCmdRef.ToolTipText = tRefCellValue
 
                         Case CommandRef.CmdDefPropName.Category
@@ -720,7 +718,7 @@ Friend Class PaletteEditorForm
                             tCmdRef.Category = tRefCellValue2
 
 
-                        Case CommandRef.CmdDefPropName.MenuImageIndex
+                        Case CommandRef.CmdDefPropName.Icon
 
                             Dim tRefCellValue1 As Integer = 0
                             Try
@@ -733,7 +731,7 @@ Friend Class PaletteEditorForm
                             tCmdRef.IconIndex = tRefCellValue1
 
 
-                        Case CommandRef.CmdDefPropName.JumpToPaletteCode
+                        Case CommandRef.CmdDefPropName.JumpToPalette
                             tCmdRef.JumpToPaletteCode = tRefCellValue
 
 
@@ -793,7 +791,7 @@ Friend Class PaletteEditorForm
                         Case CommandRef.CmdDefPropName.OpenFileName
                             tCmdRef.OpenFileName = tRefCellValue
 
-                        Case CommandRef.CmdDefPropName.TemplateDrawing
+                        Case CommandRef.CmdDefPropName.TemplateDwgs
                             tCmdRef.TemplateDrawings = New List(Of String)
                             ' The list is always replaced, so an empty cell saves an empty list
                             ' rather than keeping old entries.
@@ -939,7 +937,7 @@ Friend Class PaletteEditorForm
             Dim chosenCmdCategoryTag As CategoriesTag = Nothing
 
             Select Case toolPaletteProp
-                Case CommandRef.CmdDefPropName.JumpToPaletteCode
+                Case CommandRef.CmdDefPropName.JumpToPalette
                     CommandDef.SetJumpToPaletteCode(t4, chosenCmdPaletteRef, chosenCmdCategoryTag)
                     If md_Commands_2.SelectJumpToPalette(PaletteDefs.Main,
                                                          chosenCmdPaletteRef, chosenCmdCategoryTag,
@@ -1011,7 +1009,7 @@ Friend Class PaletteEditorForm
                     End If
 
 
-                Case CommandRef.CmdDefPropName.TemplateDrawing
+                Case CommandRef.CmdDefPropName.TemplateDwgs
 
                     Dim tFileDialog As New OpenFileDialog
                     tFileDialog.Multiselect = True
@@ -1222,7 +1220,7 @@ Friend Class PaletteEditorForm
 
                 categoryColumn = col
 
-            ElseIf t1 = CommandRef.CmdDefPropName.JumpToPaletteCode Then
+            ElseIf t1 = CommandRef.CmdDefPropName.JumpToPalette Then
                 jumbToPaletteColumn = col
             End If
         Next col

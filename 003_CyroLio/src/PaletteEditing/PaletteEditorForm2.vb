@@ -27,7 +27,7 @@ Friend Class PaletteEditorForm2
         PaletteEditor.AccessibleRole = System.Windows.Forms.AccessibleRole.Application
         PaletteEditor.AutoValidate = System.Windows.Forms.AutoValidate.EnableAllowFocusChange
         PaletteEditor.ContextMenuStrip = ViewModesMenu
-        PaletteEditor.CurrentViewMode = ucPaletteControl.ViewMode.MEDIUM_View_with_Description
+        PaletteEditor.CurrentViewMode = ucPaletteControl.ViewMode.MediumIconWidthDesc
         PaletteEditor.Dock = System.Windows.Forms.DockStyle.Fill
         PaletteEditor.Editmode = True
         PaletteEditor.Frozen = False
@@ -346,22 +346,37 @@ Friend Class PaletteEditorForm2
         End If
     End Sub
     Private Sub ShowSmall_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SmallViewItem.Click
-        ViewPaletteChange(ucPaletteControl.ViewMode.SMALL)
+        ViewPaletteChange(ucPaletteControl.ViewMode.SmallIcon)
     End Sub
     Private Sub tsmiMedium_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MediumViewItem.Click
-        ViewPaletteChange(ucPaletteControl.ViewMode.MEDIUM)
+        ViewPaletteChange(ucPaletteControl.ViewMode.MediumIcon)
     End Sub
     Private Sub ShowLarge_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LargeViewItem.Click
-        ViewPaletteChange(ucPaletteControl.ViewMode.LARGE)
+        ViewPaletteChange(ucPaletteControl.ViewMode.LargeIcon)
     End Sub
     Private Sub ShowSmallWithDescription_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SmallViewWithDescItem.Click
-        ViewPaletteChange(ucPaletteControl.ViewMode.SMALL_View_with_Description)
+        ViewPaletteChange(ucPaletteControl.ViewMode.SmallIconWithDesc)
     End Sub
     Private Sub ShowMediumWithDescription_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MediumViewWithDescItem.Click
-        ViewPaletteChange(ucPaletteControl.ViewMode.MEDIUM_View_with_Description)
+        ViewPaletteChange(ucPaletteControl.ViewMode.MediumIconWidthDesc)
     End Sub
     Private Sub ShowLargeWithDescription_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LargeViewWithDescItem.Click
-        ViewPaletteChange(ucPaletteControl.ViewMode.LARGE_View_with_Description)
+        ViewPaletteChange(ucPaletteControl.ViewMode.LargeIconWidthDesc)
+    End Sub
+    ''' <summary>
+    ''' The preview takes the view mode, and My.Settings keeps it for the next time.
+    ''' </summary>
+    Private Sub ViewPaletteChange(ByVal mode As ucPaletteControl.ViewMode)
+        PaletteEditor.CurrentViewMode = mode
+        My.Settings.ViewMode = mode
+        My.Settings.Save()
+    End Sub
+    ''' <summary>
+    ''' The group column's dialog edits the Group of the row's palette itself.
+    ''' </summary>
+    Private Sub GroupColumn_CellBeginEdit(ByVal sender As Object, ByVal e As DataGridViewCellCancelEventArgs)
+        Dim palette As PaletteDef = PaletteFromRow(Grid.Rows(e.RowIndex), False)
+        If Not palette Is Nothing Then Grid.Rows(e.RowIndex).Cells(GroupColumn.Index).Tag = palette.Group
     End Sub
 
     ''' <summary>

@@ -1,6 +1,6 @@
 Imports System.Runtime.InteropServices
 
-Namespace Strings
+Namespace PaletteEditing
 ''' <summary>
 ''' Serves each fixed text by number through GetString0 to GetString286. Each method decodes its
 ''' entry on the first call and returns the cached string afterwards. The layout attribute governs

@@ -69,17 +69,17 @@ Namespace CyroLio.ElvatiaToolPalette
         Private Shared Sub db_SetFocusRetry(FlagStatus As Boolean)
             If FlagStatus = True Then
                 ucPaletteControl.setback = 2
-                My.Settings.SetFocusManually = True
+                Global.My.Settings.SetFocusManually = True
             Else
                 ucPaletteControl.setback = 0
-                My.Settings.SetFocusManually = False
+                Global.My.Settings.SetFocusManually = False
             End If
             ' PaletteControl stays Nothing until the palette is first built, so only a live
             ' palette is told about the change.
             If PaletteControl IsNot Nothing Then
                 PaletteControl.m.SetBackChange()
             End If
-            My.Settings.Save() 'save all settings
+            Global.My.Settings.Save() 'save all settings
         End Sub
 
         'reserlect datafile
@@ -139,7 +139,7 @@ Namespace CyroLio.ElvatiaToolPalette
                 Exit Sub
             End If
 
-            Toolbox.MessageBoxX.Title = My.Application.Info.ProductName
+            Toolbox.MessageBoxX.Title = Global.My.Application.Info.ProductName
             Toolbox.MessageBoxX.Clear()
 
             'check licence for trial
@@ -161,18 +161,18 @@ Namespace CyroLio.ElvatiaToolPalette
                         End If
                         ' Building the palette uses 5 for manual focus, while the focus command
                         ' uses 2.
-                        If My.Settings.SetFocusManually = True Then
+                        If Global.My.Settings.SetFocusManually = True Then
                             ucPaletteControl.setback = 5
                         Else
                             ucPaletteControl.setback = 0
                         End If
 
                         ' The fixed GUID lets the host find this palette set's saved state again.
-                        MainPalette = New PaletteSet(My.Application.Info.ProductName, Ln.PaletteNameJG & Ln.PaletteNameJG, New Guid(Ln.CommandInst_cat_Elvatia))
+                        MainPalette = New PaletteSet(Global.My.Application.Info.ProductName, Ln.PaletteNameJG & Ln.PaletteNameJG, New Guid(Ln.CommandInst_cat_Elvatia))
                         MainPalette.Text = Ln.PaletteNameJG
                         ' The icon must sit in Resources next to the assembly. A missing file
                         ' throws and lands in the Catch below.
-                        MainPalette.Icon = New System.Drawing.Icon(IO.Path.Combine(My.Application.Info.DirectoryPath, "Resources\tools.ico"))
+                        MainPalette.Icon = New System.Drawing.Icon(IO.Path.Combine(Global.My.Application.Info.DirectoryPath, "Resources\tools.ico"))
 
                         PaletteControl = New PaletteView ' our custom user control
                         PaletteControl.SetupLaoyout(MainPalette)

@@ -1,0 +1,43 @@
+Namespace CyroLio
+    ''' <summary>
+    ''' The add-in's texts by name; each is an entry of the string table in Strings.
+    ''' </summary>
+    Friend Class Ln
+        Friend Shared ReadOnly Property Form1_Text As String = Strings.StringTable.GetString55()
+        Friend Shared ReadOnly Property Init_Core_msg1 As String = Strings.StringTable.GetString56()
+        Friend Shared ReadOnly Property Init_Core_msg2 As String = Strings.StringTable.GetString57()
+        Friend Shared ReadOnly Property Init_Core_msg3 As String = Strings.StringTable.GetString58()
+        Friend Shared ReadOnly Property Init_Core_msg4 As String = Strings.StringTable.GetString59()
+        Friend Shared ReadOnly Property Init_All_act As String = Strings.StringTable.GetString60()
+        Friend Shared ReadOnly Property Init_All_2 As String = Strings.StringTable.GetString61()
+        Friend Shared ReadOnly Property Init_All_3 As String = Strings.StringTable.GetString62()
+        Friend Shared ReadOnly Property cmd_ChangeFocusUpdate_msg1 As String = Strings.StringTable.GetString65()
+        Friend Shared ReadOnly Property cmd_ChangeFocusUpdate_msg2 As String = Strings.StringTable.GetString66()
+        Friend Shared ReadOnly Property cmd_ChangeFocusUpdate_msg3 As String = Strings.StringTable.GetString67()
+        Friend Shared ReadOnly Property cmd_ChangeFocusUpdate_2021 As String = Strings.StringTable.GetString69()
+        Friend Shared ReadOnly Property cmd_ChangeFocusUpdate_2 As String = Strings.StringTable.GetString70()
+        Friend Shared ReadOnly Property cat_elvatiaTaskPalette As String = Strings.StringTable.GetString71()
+        Friend Shared ReadOnly Property cmd_selectdata_filter As String = Strings.StringTable.GetString72()
+        Friend Shared ReadOnly Property cmd_selectdata_msg2 As String = Strings.StringTable.GetString73()
+        Friend Shared ReadOnly Property Ld_Empty_str As String = Strings.StringTable.GetString27()
+        Friend Shared ReadOnly Property cmd_selectdata_msg3 As String = Strings.StringTable.GetString74()
+        Friend Shared ReadOnly Property AcadImg_Dir As String = Strings.StringTable.GetString75()
+        Friend Shared ReadOnly Property MsgKey_NoElvatiaFolderAlertV21msg3 As String = Strings.StringTable.GetString76()
+        Friend Shared ReadOnly Property MsgKey_NoElvatiaFolderAlertV21msg2 As String = Strings.StringTable.GetString77()
+        Friend Shared ReadOnly Property cmd_ChangeFocusUpdate_6 As String = Strings.StringTable.GetString79()
+        Friend Shared ReadOnly Property cmd_ChangeFocusUpdate_3 As String = Strings.StringTable.GetString80()
+        Friend Shared ReadOnly Property CommandInst_cat_Elvatia As String = Strings.StringTable.GetString82()
+        Friend Shared ReadOnly Property PaletteNameJG As String = Strings.StringTable.GetString83()
+        Friend Shared ReadOnly Property Msg_catlogfile_retry_msg1 As String = Strings.StringTable.GetString85()
+        Friend Shared ReadOnly Property JPTPPE_cap As String = Strings.StringTable.GetString86()
+        Friend Shared ReadOnly Property tne_imgKey_palette As String = Strings.StringTable.GetString36()
+        Friend Shared ReadOnly Property tne_imgKey_palettedisp As String = Strings.StringTable.GetString87()
+        Friend Shared ReadOnly Property JPTPPE_cap1 As String = Strings.StringTable.GetString88()
+        Friend Shared ReadOnly Property JPTPPE_msg1 As String = Strings.StringTable.GetString89()
+        Friend Shared ReadOnly Property JPTPPE_msg2 As String = Strings.StringTable.GetString90()
+        Friend Shared ReadOnly Property ClassicAdefaultpaletteLOC As String = Strings.StringTable.GetString91()
+        Friend Shared ReadOnly Property ClassicAdefaultpaletteLNK As String = Strings.StringTable.GetString92()
+        Friend Shared ReadOnly Property ClassicAdefaultpalette2015LNK As String = Strings.StringTable.GetString93()
+        Friend Shared ReadOnly Property ClassicAdefaultpaletteLNKALIAS As String = Strings.StringTable.GetString96()
+    End Class
+End Namespace

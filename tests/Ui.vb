@@ -1,0 +1,59 @@
+''' <summary>
+''' Drives dialogs as a user would: a timer on the test's thread waits for the next window to
+''' open and acts on it, so that modal dialogs don't block the test.
+''' </summary>
+Friend Module Ui
+    Private mFailure As Exception
+
+    ''' <summary>
+    ''' Runs act on the next window that opens (until the returned timer is disposed). A failure
+    ''' closes the window and is thrown by Done.
+    ''' </summary>
+    Function OnNextForm(ByVal act As Action(Of Form)) As Timer
+        Dim before = Application.OpenForms.Cast(Of Form).ToList()
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               Dim f = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso Not before.Contains(x))
+                               If f Is Nothing Then Exit Sub
+                               t.Dispose()
+                               Try
+                                   act(f)
+                               Catch ex As Exception
+                                   mFailure = If(mFailure, ex)
+                                   f.Close()
+                               End Try
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    Sub Done()
+        Dim ex = mFailure
+        mFailure = Nothing
+        If ex IsNot Nothing Then Throw New Exception("in a dialog", ex)
+    End Sub
+
+    Function Find(Of T As Control)(ByVal f As Control, ByVal name As String) As T
+        Return CType(f.Controls.Find(name, True)(0), T)
+    End Function
+
+    ''' <summary>
+    ''' Clicks the button of that name, or else of that text.
+    ''' </summary>
+    Sub Click(ByVal f As Form, ByVal name As String)
+        Dim b = f.Controls.Find(name, True).OfType(Of Button).FirstOrDefault()
+        If b Is Nothing Then b = AllControls(f).OfType(Of Button).First(Function(x) x.Text = name)
+        b.PerformClick()
+    End Sub
+
+    Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+
+    ''' <summary>
+    ''' The text of a message box (Mono's MessageBox form keeps it in a field).
+    ''' </summary>
+    Function MessageText(ByVal f As Form) As String
+        Return CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+    End Function
+End Module
