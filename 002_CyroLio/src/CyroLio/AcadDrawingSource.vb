@@ -649,7 +649,7 @@ Public Class AcadDrawingSource
             Return True
         End If
 
-        If importList.Layer <> StringTable.GetString29() Then
+        If importList.Layer <> Nothing Then
             Dim layerName As String = importList.Layer.ToUpper
             For Each name As String In GetLayerList()
                 If name.ToUpper = layerName Then
@@ -659,7 +659,7 @@ Public Class AcadDrawingSource
             Next
         End If
 
-        If importList.LineType <> StringTable.GetString29() Then
+        If importList.LineType <> Nothing Then
             Dim lineTypeName As String = importList.LineType.ToUpper
             For Each name As String In GetLinetypeList()
                 If name.ToUpper = lineTypeName Then
@@ -669,7 +669,7 @@ Public Class AcadDrawingSource
             Next
         End If
 
-        If importList.TextStyle <> StringTable.GetString29() Then
+        If importList.TextStyle <> Nothing Then
             Dim textStyleName As String = importList.TextStyle.ToUpper
             For Each name As String In GetTextStyleList()
                 If name.ToUpper = textStyleName Then
@@ -679,7 +679,7 @@ Public Class AcadDrawingSource
             Next
         End If
 
-        If importList.DimStyle <> StringTable.GetString29() Then
+        If importList.DimStyle <> Nothing Then
             Dim dimStyleName As String = importList.DimStyle.ToUpper
             For Each name As String In GetDimStyleList()
                 If name.ToUpper = dimStyleName Then
@@ -689,7 +689,7 @@ Public Class AcadDrawingSource
             Next
         End If
 
-        If importList.MLeaderStyle <> StringTable.GetString29() Then
+        If importList.MLeaderStyle <> Nothing Then
             Dim mLeaderStyleName As String = importList.MLeaderStyle.ToUpper
             For Each name As String In GetMLeaderStyleList()
                 If name.ToUpper = mLeaderStyleName Then
@@ -699,7 +699,7 @@ Public Class AcadDrawingSource
             Next
         End If
 
-        If importList.TableStyle <> StringTable.GetString29() Then
+        If importList.TableStyle <> Nothing Then
             Dim tableStyleName As String = importList.TableStyle.ToUpper
             For Each name As String In GetTableStyleList()
                 If name.ToUpper = tableStyleName Then

@@ -91,7 +91,7 @@ Public Class ucPaletteControl
                 End Try
                 Dim Changedrawing As Boolean = False
                 Dim changeLayers As Boolean = False
-                If cmdRef.InsertHatch IsNot Nothing And cmdRef.InsertHatch.PatternName <> StringTable.GetString27() Then
+                If cmdRef.InsertHatch IsNot Nothing AndAlso cmdRef.InsertHatch.PatternName <> StringTable.GetString27() Then
                     changeLayers = True
                     With cmdRef.InsertHatch
                         ElvatiaToolPalette.md_Commands_2.AcadToolPaletteAliasRemover(.SourceFile)
@@ -160,7 +160,7 @@ Public Class ucPaletteControl
         ' macro still needs.
         mWaitingForStringExecuted = True
 
-        AcEdCall.acedPostCommand(StringTable.GetString149())
+        AcEdCall.acedPostCommand("FENROTORToolPalettes" & vbCr)
 
 
         ' resName collects the failures from SendGeneralPropstoNull. It is empty when everything
@@ -433,7 +433,7 @@ Public Class ucPaletteControl
     End Sub
 
     Private Shared Sub setupPropsSetValueCheck(cmdRef As ElvatiaToolPalette.CommandRef)
-        If cmdRef.InsertHatch IsNot Nothing And cmdRef.InsertHatch.PatternName <> StringTable.GetString27() Then
+        If cmdRef.InsertHatch IsNot Nothing AndAlso cmdRef.InsertHatch.PatternName <> StringTable.GetString27() Then
 
             restoreAcadWindow()
 
