@@ -31,6 +31,12 @@ Public Class PaletteDef
             If Parent.ValidateNewName(value) Then mname = value
         End Set
     End Property
+    ''' <summary>
+    ''' The name, as the category tree shows the palettes of a group.
+    ''' </summary>
+    Public Overrides Function ToString() As String
+        Return Name
+    End Function
     Public Property Description As String
         Get
             Return mdesc
