@@ -6,14 +6,14 @@ Friend Module Ui
     Private mFailure As Exception
 
     ''' <summary>
-    ''' Runs act on the next window that opens (until the returned timer is disposed). A failure
-    ''' closes the window and is thrown by Done.
+    ''' Runs act on the next window that opens (until the returned timer is disposed), or the next
+    ''' of that Name when name is given. A failure closes the window and is thrown by Done.
     ''' </summary>
-    Function OnNextForm(ByVal act As Action(Of Form)) As Timer
+    Function OnNextForm(ByVal act As Action(Of Form), Optional ByVal name As String = Nothing) As Timer
         Dim before = Application.OpenForms.Cast(Of Form).ToList()
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
-                               Dim f = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso Not before.Contains(x))
+                               Dim f = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso Not before.Contains(x) AndAlso (name Is Nothing OrElse x.Name = name))
                                If f Is Nothing Then Exit Sub
                                t.Dispose()
                                Try
@@ -56,4 +56,19 @@ Friend Module Ui
     Function MessageText(ByVal f As Form) As String
         Return CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
     End Function
+
+    ''' <summary>
+    ''' Answers a file dialog: types the file's path (or several quoted names in the dialog's
+    ''' folder) and clicks Open, once Mono's dialog has listed its folder (Open while it lists
+    ''' can hang it).
+    ''' </summary>
+    Sub ChooseFile(ByVal f As Form, ByVal name As String)
+        Dim till = Now.AddMilliseconds(500)
+        While Now < till
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        AllControls(f).OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = name
+        Click(f, "Open")
+    End Sub
 End Module

@@ -87,6 +87,11 @@ Public Class Categories
 		Me.id = myClone.id
 		Try
 			Dim cloneTags As New Dictionary(Of CategoriesTag, CategoriesTag)
+			' An owner keeps its own tag object, so that those who hold it (a grid cell, Edit) see the change.
+			For Each t In myClone.GetAllNamesValues()
+				Dim live = If(t.Owner Is Nothing, Nothing, GetCategoriesTag(t.Owner))
+				If live IsNot Nothing AndAlso live.Parent Is Me Then cloneTags(t) = live
+			Next
 			For Each k In myClone.Keys
 				CloneAdd(myClone(k), myClone.Description(k), k, myClone.Objects(k), cloneTags)
 			Next

@@ -17,7 +17,8 @@ Public Class clsNameValues_Col
     Private WithEvents mGrid As DataGridView
 
     ''' <summary>
-    ''' enableEdit lets the dialog add, delete and rename categories.
+    ''' enableEdit lets the dialog add and delete categories; picking (and renaming) needs the
+    ''' dialog's grid editable either way.
     ''' </summary>
     Public Sub New(ByVal sheet As datagridSpreadsheet, ByVal column As DataGridViewColumn, ByVal categories As Categories, ByVal title As String, ByVal enableEdit As Boolean)
         mSheet = sheet
@@ -41,6 +42,6 @@ Public Class clsNameValues_Col
             tag = New CategoriesTag(mCategories)
             tag.Value = Convert.ToString(cell.Value)
         End If
-        If Categories.Edit(tag, mTitle, mGrid.FindForm, mEnableEdit, mEnableEdit) Then cell.Value = tag.Value
+        If Categories.Edit(tag, mTitle, mGrid.FindForm, mEnableEdit, True) Then cell.Value = tag.Value
     End Sub
 End Class

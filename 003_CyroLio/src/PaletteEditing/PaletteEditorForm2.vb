@@ -69,6 +69,8 @@ Friend Class PaletteEditorForm2
             ' selected one in the side panel.
             DataGridView1_CellEndEdit(Nothing, Nothing)
             Me.mpaletteditor = palref
+            ' A row selected by code is not the current row, which the call above shows.
+            If Not PaletteEditor._palette Is palref Then PaletteEditor.ShowPalette(palref)
         Catch ex As Exception
         End Try
     End Sub
@@ -402,7 +404,8 @@ Friend Class PaletteEditorForm2
     End Sub
 
     Private Sub lb_importatcs_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ImportAtcFileItem.Click
-        Dim showfolder As Boolean
+        ' With Ctrl held, the .atc files of a whole folder are imported.
+        Dim showfolder As Boolean = Control.ModifierKeys = Keys.Control
         Dim atcfiles_ As String()
         If showfolder Then
             Dim path As String
@@ -517,6 +520,7 @@ Friend Class PaletteEditorForm2
         Try
             Me.Text = StringTable.GetString99() & pt.DataPath
             pt.Reload()
+            pt.Import_Palettes_All()
             LoadPalettes(pt, Nothing, True, True)
         Catch ex As Exception
             MessageBoxX.Show(StringTable.GetString100() & ex.Message, False, True, False)

@@ -200,7 +200,23 @@ Namespace CyroLio.ElvatiaToolPalette
             End If
         End Sub
 
-
+        ''' <summary>
+        ''' The palette editor: the same version and licence checks as the palette, then the
+        ''' palette sheet of the main palettes.
+        ''' </summary>
+        <CommandMethod("JTBWPLUGINS", "FENROTORToolPalettes_Editor", CommandFlags.Modal)>
+        Public Shared Sub ElvatiaPaletteEditor()
+            If ValidCadVersion(25.1) = False Then
+                MessageBox.Show(Ln.cmd_ChangeFocusUpdate_2, Ln.cat_elvatiaTaskPalette, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Exit Sub
+            End If
+            Dim dbl As FENROTOR_World.License = CyroLio.StartUp_Class_1.License
+            Dim checkFlag As Boolean = False
+            Dim trialValue As Integer = 0
+            If dbl.CheckLicenseOrTrial(checkFlag, trialValue, False) = db_oldStartInModelSpace Then
+                Global.PaletteEditing.LayoutStore.ShowPaletteManager(PaletteDefs.Main)
+            End If
+        End Sub
 
 
 
