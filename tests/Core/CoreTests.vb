@@ -141,7 +141,7 @@ Public Class CoreTests
         Assert.Equal("line.png", Path.GetFileName(CommandButtonIcons.GetIconPath(wall.IconIndex)))
         Assert.False(wall.IconIsUnknown)
         With wall.SetupProps
-            Assert.Equal({"Walls", "DASHED", "35", "16711680"}, {.Layer, .LineType, .LineWeight.ToString, .Rgb.ToString})
+            Assert.Equal({"Walls", "DASHED", "2.5", "35", "16711680"}, {.Layer, .LineType, .LinetypeScale.ToString(Globalization.CultureInfo.InvariantCulture), .LineWeight.ToString, .Rgb.ToString})
         End With
         Assert.Equal("Inserts", drafting(2))
         With door.InsertBlock

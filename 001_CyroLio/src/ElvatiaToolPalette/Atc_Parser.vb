@@ -625,7 +625,7 @@ Namespace ElvatiaToolPalette
 
                             Case StringTable.DecodedString334()
                                 _GetX(reader, dScale)
-                                dScale = co.Tolerance
+                                co.Tolerance = dScale
 
                             Case StringTable.DecodedString335()
                                 _GetW(reader, iWeight)
