@@ -4,11 +4,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 dotnet build tests/Tests.vbproj -nologo -v q
 export MONO_IOMAP=all
-if [ -z "${DISPLAY:-}" ]; then
-  Xvfb :97 -screen 0 1280x1024x24 >/dev/null 2>&1 &
-  trap 'kill $! 2>/dev/null || true' EXIT
-  export DISPLAY=:97
-  sleep 1
-fi
 runner="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
-mono "$runner" tests/bin/Debug/Tests.dll -parallel none "$@"
+run=(mono "$runner" tests/bin/Debug/Tests.dll -parallel none "$@")
+[ -n "${DISPLAY:-}" ] || run=(xvfb-run -a -s "-screen 0 1280x1024x24" "${run[@]}")
+"${run[@]}"
