@@ -63,12 +63,24 @@ Friend Module Ui
     ''' can hang it).
     ''' </summary>
     Sub ChooseFile(ByVal f As Form, ByVal name As String)
+        Listed()
+        AllControls(f).OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = name
+        Click(f, "Open")
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the file of that name in a file dialog's list, once the dialog has listed its folder.
+    ''' </summary>
+    Sub ClickListedFile(ByVal f As Form, ByVal name As String)
+        Listed()
+        AllControls(f).OfType(Of ListView).First().Items.Cast(Of ListViewItem).First(Function(i) i.Text = name).Selected = True
+    End Sub
+
+    Private Sub Listed()
         Dim till = Now.AddMilliseconds(500)
         While Now < till
             Application.DoEvents()
             Threading.Thread.Sleep(10)
         End While
-        AllControls(f).OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = name
-        Click(f, "Open")
     End Sub
 End Module

@@ -149,8 +149,20 @@ Module Program
     Private Ui As Control
     Private Busy As Boolean
 
+    ''' <summary>
+    ''' Under AutoCAD the entry program is native, so the add-in sees no entry assembly and
+    ''' My.Application.Info gives the add-in's own folder and name: the host runs in a second
+    ''' AppDomain, where the same holds.
+    ''' </summary>
     <STAThread>
     Sub Main(args As String())
+        Dim domain = AppDomain.CreateDomain("AutoCAD")
+        domain.SetData("args", args)
+        domain.DoCallBack(AddressOf Start)
+    End Sub
+
+    Private Sub Start()
+        Dim args = CType(AppDomain.CurrentDomain.GetData("args"), String())
         System.Windows.Forms.Application.EnableVisualStyles()
         Host = New AcadHost With {.Input = New QueueReader, .Output = Console.Out}
         Editor.Echo = Console.IsInputRedirected

@@ -86,7 +86,8 @@ Public Class AddInTests
     <Fact>
     Public Sub SelectDataFileSavesTheChosenFileReloadsAndWarnsWithoutImages()
         Dim dir = NewFolder()
-        Dim file = IO.Path.Combine(dir, "pal.json")
+        Main1.DataFolder.Texts.Clear()
+        Dim file = IO.Path.Combine(dir, Main1.DataFileName) ' the default data file name
         Dim defs As New PaletteDefs(file)
         Dim p As New PaletteDef("Chosen", defs)
         defs.Save(file)
@@ -97,9 +98,11 @@ Public Class AddInTests
                                warning = Ui.MessageText(m)
                                m.Close()
                            End Sub
+        ' The dialog lists it in its folder, and it is picked by clicking it.
         Using Ui.OnNextForm(Sub(f)
-                                Ui.AllControls(f).OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
                                 watch = Ui.OnNextForm(catchWarning)
+                                Ui.ChooseFile(f, dir)
+                                Ui.ClickListedFile(f, IO.Path.GetFileName(file))
                                 Ui.Click(f, "Open")
                             End Sub)
             said = Run("FENROTORToolPalettes_SelectDataFile")
@@ -107,10 +110,10 @@ Public Class AddInTests
         watch.Dispose()
         Ui.Done()
         Assert.Equal(dir, Main1.DataFolderPath)
-        Assert.Equal("pal.json", Main1.DataFileName)
+        Assert.Equal(IO.Path.GetFileName(file), Main1.DataFileName)
         Assert.NotNull(PaletteDefs.Main.ItemViaName("Chosen"))
         Assert.Contains(dir, said)
-        Assert.Contains("pal.json", said)
+        Assert.Contains(IO.Path.GetFileName(file), said)
         Assert.NotNull(warning)
 
         ' Cancel keeps the chosen file; with the images folder there, nothing warns.
@@ -125,7 +128,7 @@ Public Class AddInTests
         watch.Dispose()
         Ui.Done()
         Assert.Equal(dir, Main1.DataFolderPath)
-        Assert.Equal("pal.json", Main1.DataFileName)
+        Assert.Equal(IO.Path.GetFileName(file), Main1.DataFileName)
         Assert.Null(warning)
     End Sub
 

@@ -704,7 +704,7 @@ Namespace Global.App.Strings
             Return "DataFileName" ' key in Texts
         End Function
         Friend Shared Function DecodedString257() As String
-            Return "Palettes.json" ' default data file
+            Return "Palettes.dat" ' default data file
         End Function
 
         ' ---- PaletteDef
