@@ -13,19 +13,17 @@ Public Class clsNameValues_Col
     Private mColumn As DataGridViewColumn
     Private mCategories As Categories
     Private mTitle As String
-    Private mEnableEdit As Boolean
     Private WithEvents mGrid As DataGridView
 
     ''' <summary>
-    ''' enableEdit lets the dialog add and delete categories; picking (and renaming) needs the
-    ''' dialog's grid editable either way.
+    ''' The dialog always lets the user add, delete, rename and pick; enableEdit is not read, as
+    ''' the command sheet passes False and the palette sheet True for the same dialog.
     ''' </summary>
     Public Sub New(ByVal sheet As datagridSpreadsheet, ByVal column As DataGridViewColumn, ByVal categories As Categories, ByVal title As String, ByVal enableEdit As Boolean)
         mSheet = sheet
         mColumn = column
         mCategories = categories
         mTitle = title
-        mEnableEdit = enableEdit
         mGrid = column.DataGridView
     End Sub
 
@@ -42,6 +40,13 @@ Public Class clsNameValues_Col
             tag = New CategoriesTag(mCategories)
             tag.Value = Convert.ToString(cell.Value)
         End If
-        If Categories.Edit(tag, mTitle, mGrid.FindForm, mEnableEdit, True) Then cell.Value = tag.Value
+        If Categories.Edit(tag, mTitle, mGrid.FindForm, True, True) Then
+            cell.Value = tag.Value
+            ' A rename shows in the other cells too, which the sheet reads back by name.
+            For Each row As DataGridViewRow In mGrid.Rows
+                Dim rowTag As CategoriesTag = TryCast(row.Cells(mColumn.Index).Tag, CategoriesTag)
+                If rowTag IsNot Nothing Then row.Cells(mColumn.Index).Value = rowTag.Value
+            Next
+        End If
     End Sub
 End Class

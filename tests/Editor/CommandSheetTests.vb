@@ -287,27 +287,35 @@ Public Class CommandSheetTests
     End Sub
 
     <Fact>
-    Public Sub CategoryEditsAreKeptOnOkAndRolledBackOnCancel()
-        Dim defs = NewData()
+    Public Sub LoadedCategoriesArePickedAddedAndRenamedKeptOnOkAndRolledBackOnCancel()
+        Dim main = NewData()
+        Cmd(main, "Door").Category.Value = "Mech"
+        main.Save()
         For Each button In {"CancelButton", "OkButton"}
+            ' Loaded anew: for Cancel, one palette's commands (partial import); for OK, all.
+            Dim defs As New PaletteDefs(main.DataPath)
+            If button = "OkButton" Then defs.Import_Palettes_All() Else defs.Import_Palettes_Partial(defs.ItemViaName("Walls").Key)
+            Assert.Single(defs.CommandCategories.Objects(defs.CommandCategories.Has("Mech")))
             Using OnSheet(Sub(f, g)
                               Dim cell = Pick(g, "Wall", Prop.Category, "frmEditCategories",
                                               Sub(d)
                                                   Dim dg = Ui.Find(Of DataGridView)(d, "DataGridView1")
                                                   Dim named = Function(n As String) dg.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("dcolName").Value) = n).Index
+                                                  Ui.Click(d, "cmdAdd")
                                                   Enter(dg, named("Arch"), dg.Columns("dcolCheckbox").Index, True)
                                                   Enter(dg, named("Mech"), dg.Columns("dcolName").Index, "Mechanical")
                                                   Ui.Click(d, "cmdOK")
                                               End Sub)
-                              Assert.Equal("Arch", cell)
+                              Assert.Equal("Arch; Category 1", cell)
+                              Assert.Equal("Mechanical", g.Rows(Row(g, "Door")).Cells(Col(g, Prop.Category)).Value)
                               Ui.Click(f, button)
                           End Sub)
                 Store("ShowCommandEditor", defs.Commands)
             End Using
             Ui.Done()
             Dim kept = button = "OkButton"
-            Assert.Equal(If(kept, "Arch", ""), Cmd(defs, "Wall").Category.Value)
-            Assert.Equal(If(kept, "Mechanical", "Mech"), defs.CommandCategories.Values.Last)
+            Assert.Equal(If(kept, "Arch; Category 1", ""), Cmd(defs, "Wall").Category.Value)
+            Assert.Equal(If(kept, "Mechanical", "Mech"), Cmd(defs, "Door").Category.Value)
         Next
     End Sub
 

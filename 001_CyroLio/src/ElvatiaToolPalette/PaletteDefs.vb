@@ -317,6 +317,8 @@ Namespace ElvatiaToolPalette
                     If .commandCat IsNot Nothing Then
                         Me.CommandCategories.FromSerializableData(.commandCat)
                         Me.PaletteGroups.FromSerializableData(.paletteCat)
+                        ' Drops the tags owned by command keys; each command takes its categories from its record.
+                        Me.CommandCategories.ApplyToObjectsCollection(Me.Commands)
 
                     Else
                         For Each cat As String In .CategoryNames
@@ -597,6 +599,8 @@ Namespace ElvatiaToolPalette
                 If .commandCat IsNot Nothing Then
                     Me.CommandCategories.FromSerializableData(.commandCat)
                     Me.PaletteGroups.FromSerializableData(.paletteCat)
+                    ' Drops the tags owned by command keys; each command takes its categories from its record.
+                    Me.CommandCategories.ApplyToObjectsCollection(Me.Commands)
 
                 Else
                     For Each cat As String In .CategoryNames
