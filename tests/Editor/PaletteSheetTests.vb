@@ -268,30 +268,18 @@ Public Class PaletteSheetTests
     End Sub
 
     <Fact>
-    Public Sub ImportsAtcFilesAFolderAndArgGroupsWithTheirLogs()
+    Public Sub ImportsAtcFilesAndArgGroupsWithTheirLogs()
         Dim f = OpenSheet(), g = Grid(f)
         Dim logs As New List(Of List(Of String))
 
-        ' With Ctrl held, a folder's .atc files are imported.
-        Dim folder = IO.Path.Combine(IO.Path.GetDirectoryName(File), "atc")
-        IO.Directory.CreateDirectory(folder)
-        IO.File.Copy(Data("drafting.atc"), IO.Path.Combine(folder, "drafting.atc"))
-        Ui.OnNextForm(Sub(d)
-                          CType(Member(d, "owner"), FolderBrowserDialog).SelectedPath = folder
-                          Ui.Click(d, "OK")
-                      End Sub)
-        HoldCtrl(True)
-        Try
-            Press(f, "ImportAtcFileItem")
-        Finally
-            HoldCtrl(False)
-        End Try
+        Ui.OnNextForm(Sub(d) Ui.ChooseFile(d, Data("drafting.atc")))
+        Press(f, "ImportAtcFileItem")
         Pump()
         Ui.Done()
         logs.Add(TakeLog())
         Assert.Equal("3", CStr(Row(g, "Drafting").Cells(5).FormattedValue))
 
-        ' Files: a palette already there is imported once.
+        ' A palette already there is imported once.
         Ui.OnNextForm(Sub(d) Ui.ChooseFile(d, """" & Data("details.atc") & """ """ & Data("drafting.atc") & """"))
         Press(f, "ImportAtcFileItem")
         Pump()
@@ -384,15 +372,5 @@ Public Class PaletteSheetTests
         Ui.Done()
         Assert.Equal("", CStr(CallByName(Settings(), "AdminPassword", CallType.Get)))
         Assert.False(CType(Member(f, "SignOutButton"), Button).Enabled)
-    End Sub
-
-    ''' <summary>
-    ''' Holds Ctrl down (or lets it go) as the display's keyboard state that Control.ModifierKeys
-    ''' reads under Mono.
-    ''' </summary>
-    Private Shared Sub HoldCtrl(down As Boolean)
-        Dim x11 = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
-        Dim keyboard = x11.GetField("Keyboard", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
-        CType(Member(keyboard, "key_state_table"), Byte())(Keys.ControlKey) = If(down, CByte(&H80), CByte(0))
     End Sub
 End Class

@@ -404,8 +404,7 @@ Friend Class PaletteEditorForm2
     End Sub
 
     Private Sub lb_importatcs_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ImportAtcFileItem.Click
-        ' With Ctrl held, the .atc files of a whole folder are imported.
-        Dim showfolder As Boolean = Control.ModifierKeys = Keys.Control
+        Dim showfolder As Boolean
         Dim atcfiles_ As String()
         If showfolder Then
             Dim path As String
