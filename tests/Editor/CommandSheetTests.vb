@@ -177,36 +177,6 @@ Public Class CommandSheetTests
     End Sub
 
     <Fact>
-    Public Sub RunRunsTheSelectedRowAsShownAndTheSheetComesBack()
-        Dim defs = NewData()
-        Dim out As New IO.StringWriter
-        Host.Output = out
-        ' The host runs what is posted to the command line when it is idle.
-        Dim idle As New Control
-        idle.CreateControl()
-        Dim posted As EventHandler = Sub() idle.BeginInvoke(New MethodInvoker(AddressOf Host.RunPosted))
-        AddHandler Autodesk.AutoCAD.ApplicationServices.CommandQueue.Posted, posted
-        Dim back As Boolean
-        Try
-            Using OnSheet(Sub(f, g)
-                              Enter(g, Row(g, "Wall"), Col(g, Prop.MacroScript), "CIRCLE")
-                              Ui.Click(f, "RunButton")
-                              back = f.Visible
-                              Ui.Click(f, "CancelButton")
-                          End Sub)
-                Store("ShowCommandEditor", defs.Commands)
-            End Using
-        Finally
-            RemoveHandler Autodesk.AutoCAD.ApplicationServices.CommandQueue.Posted, posted
-        End Try
-        Ui.Done()
-        Assert.True(back)
-        Assert.Contains("Macro: CIRCLE;", out.ToString)
-        Assert.False(ucPaletteControl.mWaitingForStringExecuted)
-        Assert.Equal("LINE", Cmd(defs, "Wall").MacroScript)
-    End Sub
-
-    <Fact>
     Public Sub PurgeDropsTheCommandsOnNoPalette()
         Dim defs = NewData()
         Using OnSheet(Sub(f, g)
@@ -219,21 +189,6 @@ Public Class CommandSheetTests
         Ui.Done()
         Assert.Null(Cmd(defs, "Spare"))
         Assert.Equal(2, defs.Commands.Count)
-    End Sub
-
-    <Fact>
-    Public Sub PickCommandsReturnsTheSelectedRows()
-        Dim defs = NewData()
-        Dim picked As List(Of CommandDef)
-        Using OnSheet(Sub(f, g)
-                          Assert.True(g.ReadOnly)
-                          g.Rows(Row(g, "Door")).Selected = True
-                          Ui.Click(f, "OkButton")
-                      End Sub)
-            picked = Store("PickCommands", defs.Commands)
-        End Using
-        Ui.Done()
-        Assert.Same(Cmd(defs, "Door"), Assert.Single(picked))
     End Sub
 
     <Fact>

@@ -108,7 +108,7 @@ Friend Class PaletteEditorForm
             InsertRowButton.Visible = xAllowAddRows
             PurgeButton.Visible = xAllowDeleteRows
 
-            RunButton.Visible = toolPaletteCmdRefsList Is Nothing
+            RunButton.Visible = False
             If toolPaletteCmdRefsList Is Nothing Then
                 If Not xAllowDeleteRows AndAlso Not xToolPaletteCmdRefsListLockColumns Then
                     ' Without tool palette columns and without delete, the Run button sits 15
@@ -1242,9 +1242,11 @@ Friend Class PaletteEditorForm
 
         Me.runCommandRef = cmdRef
 
-        ' RunCommand blocks until RunCommandClose clears runCommandRef, and the form is shown
-        ' again afterwards.
-        RunCommand()
+        ' RunCommand blocks until RunCommandClose clears runCommandRef. Wait keeps this handler
+        ' here until then, and the form is shown again afterwards.
+        Dim t1 As New Threading.Tasks.Task(AddressOf RunCommand)
+        t1.Start()
+        t1.Wait()
         MyBase.Show()
     End Sub
 
@@ -1254,9 +1256,7 @@ Friend Class PaletteEditorForm
         AddHandler md_Commands_2.RunCommandDone, AddressOf RunCommandClose
         Hide()
         ucPaletteControl.RunCommand(Nothing, runCommandRef)
-        ' The host runs the posted palette command, which raises RunCommandDone, while this waits.
         Do
-            Application.DoEvents()
         Loop Until runCommandRef Is Nothing
 
     End Sub
