@@ -470,7 +470,7 @@ Namespace ElvatiaToolPalette
                                 Case StringTable.DecodedString320()
                                     objCMD.GetMLeaderProps().Tolerance = ElementValue
                                 Case StringTable.DecodedString321()
-                                    objCMD.GetMLeaderProps().ExtensionLength = ElementValue
+                                    objCMD.GetMLeaderProps().ArrowSize = ElementValue
                                 Case StringTable.DecodedString322()
                                     objCMD.GetMLeaderProps().Gap = ElementValueText
                                 Case StringTable.DecodedString41()

@@ -464,6 +464,7 @@ Friend Class DimensionStyle
     Private m_dTextHeight As Double
     Private m_strUnits As String
     Private m_dGap As Double
+    Private m_dArrowSize As Double
 
     Public Property ArrowStyle() As String
         Get
@@ -573,6 +574,15 @@ Friend Class DimensionStyle
         End Get
         Set(ByVal Value As Double)
             m_dGap = Value
+        End Set
+    End Property
+
+    Public Property ArrowSize() As Double
+        Get
+            Return m_dArrowSize
+        End Get
+        Set(ByVal Value As Double)
+            m_dArrowSize = Value
         End Set
     End Property
 
