@@ -21,14 +21,8 @@ Namespace FENROTOR_World
             Days
         End Enum
 
-        Private ReadOnly mOptions As LicenseOptions
-
-        Private Sub New(options As LicenseOptions)
-            mOptions = options
-        End Sub
-
         Public Shared Function NewLicense(options As LicenseOptions, key As String) As License
-            Return New License(options)
+            Return New License
         End Function
 
         ''' <summary>

@@ -137,18 +137,10 @@ Namespace Autodesk.AutoCAD.ApplicationServices
     Public Class Document
         Public ReadOnly Property Database As Database
         Public ReadOnly Property Editor As New Editor
-        Friend LockCount As Integer
 
         Friend Sub New(db As Database)
             Database = db
         End Sub
-
-        ''' <summary>The file name, or Drawing1.dwg for a new drawing.</summary>
-        Public ReadOnly Property Name As String
-            Get
-                Return If(Database.Filename, "Drawing1.dwg")
-            End Get
-        End Property
 
         ''' <summary>True when the drawing was read from a file.</summary>
         Public ReadOnly Property IsNamedDrawing As Boolean
@@ -159,7 +151,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
 
         ''' <summary>Locks the document until the lock is disposed.</summary>
         Public Function LockDocument() As DocumentLock
-            Return New DocumentLock(Me)
+            Return New DocumentLock
         End Function
 
         ''' <summary>Queues the string for the command line; the host runs it when the running command is done.</summary>
@@ -170,16 +162,8 @@ Namespace Autodesk.AutoCAD.ApplicationServices
 
     Public Class DocumentLock
         Implements IDisposable
-        Private mDoc As Document
-
-        Friend Sub New(doc As Document)
-            mDoc = doc
-            doc.LockCount += 1
-        End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            If mDoc IsNot Nothing Then mDoc.LockCount -= 1
-            mDoc = Nothing
         End Sub
     End Class
 

@@ -11,7 +11,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
 
     Public Enum OpenMode
         ForRead
-        ForWrite
     End Enum
 
     Public Enum DuplicateRecordCloning
@@ -61,24 +60,19 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Inherits ObjectModel.Collection(Of ObjectId)
     End Class
 
-    ''' <summary>Pairs each cloned object with its copy.</summary>
     Public Class IdMapping
-        Friend ReadOnly Pairs As New Dictionary(Of ObjectId, ObjectId)
     End Class
 
     Public Class DBObject
         Friend Db As Database
-        Friend IsWriteEnabled As Boolean
 
         Public Sub UpgradeOpen()
-            IsWriteEnabled = True
         End Sub
 
         ''' <summary>A copy of this object for another database.</summary>
         Friend Overridable Function CloneTo(db As Database) As DBObject
             Dim c = CType(MemberwiseClone(), DBObject)
             c.Db = db
-            c.IsWriteEnabled = False
             Return c
         End Function
     End Class
@@ -295,7 +289,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Function GetObject(id As ObjectId, mode As OpenMode) As DBObject
             If id.Obj Is Nothing Then Throw New ArgumentException("The id refers to no object.", NameOf(id))
             If id.Obj.Db IsNot Nothing AndAlso id.Obj.Db.IsDisposed Then Throw New ObjectDisposedException("Database")
-            If mode = OpenMode.ForWrite Then id.Obj.UpgradeOpen()
             Return id.Obj
         End Function
 
@@ -462,18 +455,16 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         ''' </summary>
         Public Sub WblockCloneObjects(identifiers As ObjectIdCollection, ownerId As ObjectId, mapping As IdMapping, cloning As DuplicateRecordCloning, deferTranslation As Boolean)
             For Each id As ObjectId In identifiers
-                Dim copy As DBObject
                 If TypeOf ownerId.Obj Is SymbolTable AndAlso TypeOf id.Obj Is SymbolTableRecord Then
                     Dim table = CType(ownerId.Obj, SymbolTable)
                     Dim rec = CType(id.Obj, SymbolTableRecord)
                     If table.NewRecord(rec.Name).GetType IsNot rec.GetType Then Throw New ArgumentException("The record does not belong in that table.")
-                    copy = If(table.Find(rec.Name), table.Add(CType(rec.CloneTo(table.Db), SymbolTableRecord)))
+                    If table.Find(rec.Name) Is Nothing Then table.Add(CType(rec.CloneTo(table.Db), SymbolTableRecord))
                 ElseIf TypeOf ownerId.Obj Is DBDictionary AndAlso TypeOf id.Obj Is DictionaryStyle Then
-                    copy = CType(ownerId.Obj, DBDictionary).GetOrAdd(CType(id.Obj, DictionaryStyle).Name)
+                    CType(ownerId.Obj, DBDictionary).GetOrAdd(CType(id.Obj, DictionaryStyle).Name)
                 Else
                     Throw New ArgumentException("The owner must be a symbol table or a dictionary of the same kind as the objects.")
                 End If
-                mapping.Pairs(id) = New ObjectId(copy)
             Next
         End Sub
 
@@ -494,8 +485,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Case "CMLEADERSTYLE" : value = CType(mMLeaderstyle.Obj, DictionaryStyle).Name
                 Case "CELTSCALE" : value = Celtscale
                 Case "DIMSCALE" : value = mDimscale
-                Case "DWGNAME" : value = If(Filename Is Nothing, "Drawing1.dwg", Path.GetFileName(Filename))
-                Case "DWGPREFIX" : value = If(Filename Is Nothing, "", Path.GetDirectoryName(Path.GetFullPath(Filename)) & Path.DirectorySeparatorChar)
                 Case Else : Return False
             End Select
             Return True
@@ -516,7 +505,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Case "CMLEADERSTYLE" : mMLeaderstyle = mMLeaderStyles(text)
                 Case "CELTSCALE" : Celtscale = Convert.ToDouble(value, CultureInfo.InvariantCulture)
                 Case "DIMSCALE" : mDimscale = Convert.ToDouble(value, CultureInfo.InvariantCulture)
-                Case "DWGNAME", "DWGPREFIX" : Throw New InvalidOperationException(name & " is read-only.")
                 Case Else : Return False
             End Select
             Return True

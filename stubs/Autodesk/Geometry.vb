@@ -13,10 +13,6 @@ Namespace Autodesk.AutoCAD.Geometry
             Me.Y = y
             Me.Z = z
         End Sub
-
-        Public Overrides Function ToString() As String
-            Return String.Format(Globalization.CultureInfo.InvariantCulture, "({0},{1},{2})", X, Y, Z)
-        End Function
     End Structure
 
 End Namespace

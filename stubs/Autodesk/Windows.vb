@@ -5,9 +5,7 @@
 Namespace Autodesk.AutoCAD.Windows
 
     Public Enum DockSides
-        None
         Left
-        Right
     End Enum
 
     ''' <summary>
@@ -43,7 +41,7 @@ Namespace Autodesk.AutoCAD.Windows
             End Get
         End Property
 
-        ''' <summary>Left or Right places the window at that edge of the screen, as tall as the screen.</summary>
+        ''' <summary>Left places the window at the left edge of the screen, as tall as the screen.</summary>
         Public Shadows Property Dock As DockSides
             Get
                 Return mDock
@@ -52,7 +50,6 @@ Namespace Autodesk.AutoCAD.Windows
                 mDock = value
                 Dim area = System.Windows.Forms.Screen.PrimaryScreen.WorkingArea
                 If value = DockSides.Left Then Bounds = New System.Drawing.Rectangle(area.Left, area.Top, Width, area.Height)
-                If value = DockSides.Right Then Bounds = New System.Drawing.Rectangle(area.Right - Width, area.Top, Width, area.Height)
             End Set
         End Property
 
