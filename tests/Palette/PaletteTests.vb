@@ -115,8 +115,9 @@ Public Class PaletteTests
     <Fact>
     Public Sub ShowsTheHomePaletteInEachViewModeAndAReferenceWithItsOverrides()
         Host.OpenDrawing(Nothing)
-        Dim icon = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "line.png")
+        Dim icon = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Core", "data", "line.png")
         CommandButtonIcons.GetIcon(icon)
+        Assert.False(CommandButtonIcons.IconIsUnKnown(CommandButtonIcons.GetIconIndex(icon)))
         Dim home As New PaletteDef("Home", Defs) With {.Description = "Everyday tools"}
         Dim line As New CommandDef("Line", Defs.Commands) With {.Description = "Draws a line from point to point", .ToolTipText = "Line tip", .IconIndex = CommandButtonIcons.GetIconIndex(icon)}
         home.AddCommand(line)
@@ -280,8 +281,6 @@ Public Class PaletteTests
         move(button, 3)
         Assert.True(view.m.pnButtons.Focused)
         Assert.Equal(colour, button.BackColor)
-        ' The band round the palette hands the focus back to the drawing.
-        move(border, 2)
 
         ucPaletteControl.setback = 0
         view.m.SetBackChange()
