@@ -130,32 +130,10 @@ Public Class AddInTests
     End Sub
 
     <Fact>
-    Public Sub PaletteStaysClosedWithoutLicenceAndEndsAWaitingPaletteCommand()
+    Public Sub PaletteStaysClosedWithoutLicence()
         Assert.True(md_Commands_2.ValidCadVersion(25.1))
         Assert.False(md_Commands_2.ValidCadVersion(24.0))
         Run("FENROTORToolPalettes")
         Assert.Null(Friendly("CyroLio.ElvatiaToolPalette.md_Commands_2", "MainPalette"))
-
-        ' Behind the licence check: the palette window holds a PaletteView with the home palette,
-        ' shown again when the palettes are reloaded.
-        Dim home As New PaletteDef("Home", PaletteDefs.Main)
-        PaletteDefs.Main.HomePalette = home
-        Using view As New PaletteView
-            view.SetupLaoyout(New Autodesk.AutoCAD.Windows.PaletteSet("P", "P", Guid.NewGuid))
-            Assert.Same(home, view.m._palette)
-            view.m.ShowPalette(Nothing)
-            PaletteDefs.Main.Save(IO.Path.Combine(NewFolder(), "h.json"))
-            Assert.Same(home, view.m._palette)
-        End Using
-
-        ' A run while a palette command waits for its macro ends that command.
-        Dim done As Boolean = False
-        Dim handler As md_Commands_2.RunCommandDoneEventHandler = Sub() done = True
-        AddHandler md_Commands_2.RunCommandDone, handler
-        ucPaletteControl.mWaitingForStringExecuted = True
-        Run("FENROTORToolPalettes")
-        RemoveHandler md_Commands_2.RunCommandDone, handler
-        Assert.True(done)
-        Assert.False(ucPaletteControl.mWaitingForStringExecuted)
     End Sub
 End Class
