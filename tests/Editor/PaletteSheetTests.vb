@@ -334,19 +334,32 @@ Public Class PaletteSheetTests
     <Fact>
     Public Sub PaletteGroupsTroubleShooterAndSignOut()
         Dim f = OpenSheet(), g = Grid(f)
-        ' The groups tree lists the palettes of each group by name; Beta is moved into G1.
+        ' The groups tree lists the palettes of each group by name; Beta is moved into G1, Alpha
+        ' from the palette list is put into G2 as well, and a group is added and named G3.
         Dim tree As List(Of String) = Nothing
         Ui.OnNextForm(Sub(d)
-                          Dim t = CType(d, Toolbox.frmEditCategoriesTree).TreeView2
+                          Dim e = CType(d, Toolbox.frmEditCategoriesTree), t = e.TreeView2
                           tree = t.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text & ":" & String.Join(",", n.Nodes.Cast(Of TreeNode).Select(Function(x) x.Text))).ToList
-                          Dim at = t.PointToScreen(New Point(t.Nodes(0).Bounds.X + 2, t.Nodes(0).Bounds.Y + 2))
-                          CType(d, Toolbox.frmEditCategoriesTree).TreeView_DragDrop(t, New DragEventArgs(New DataObject(t.Nodes(1).Nodes(0)), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move))
+                          Dim drop = Sub(node As TreeNode, target As TreeNode)
+                                         Dim at = t.PointToScreen(New Point(target.Bounds.X + 2, target.Bounds.Y + 2))
+                                         e.TreeView_DragDrop(t, New DragEventArgs(New DataObject(node), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move))
+                                     End Sub
+                          drop(t.Nodes(1).Nodes(0), t.Nodes(0))
+                          drop(e.TreeView1.Nodes(0), t.Nodes(1))
+                          t.SelectedNode = t.Nodes(1)
+                          Ui.Click(d, "cmdAdd")
+                          Ui.OnNextForm(Sub(b)
+                                            Ui.AllControls(b).OfType(Of TextBox).First.Text = "G3"
+                                            Ui.Click(b, "OK")
+                                        End Sub)
+                          Ui.Click(d, "cmdEdit")
                           Ui.Click(d, "cmdOK")
                       End Sub)
         Press(f, "EditPaletteGroupsItem")
         Ui.Done()
         Assert.Equal({"G1:Alpha", "G2:Beta"}, tree)
-        Assert.Equal("G1", Row(g, "Beta").Cells(3).Value)
+        Assert.Equal({"G1", "G1; G2"}, {Row(g, "Beta").Cells(3).Value, Row(g, "Alpha").Cells(3).Value})
+        Assert.Equal({"G1", "G2", "G3"}, PaletteDefs.Main.PaletteGroups.Values)
 
         ' Convert macros: a navigation macro becomes a jump; a missing palette is logged; the
         ' test palette is collected, listed and shown.
