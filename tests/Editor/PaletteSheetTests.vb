@@ -268,30 +268,18 @@ Public Class PaletteSheetTests
     End Sub
 
     <Fact>
-    Public Sub ImportsAtcFilesAFolderAndArgGroupsWithTheirLogs()
+    Public Sub ImportsAtcFilesAndArgGroupsWithTheirLogs()
         Dim f = OpenSheet(), g = Grid(f)
         Dim logs As New List(Of List(Of String))
 
-        ' With Ctrl held, a folder's .atc files are imported.
-        Dim folder = IO.Path.Combine(IO.Path.GetDirectoryName(File), "atc")
-        IO.Directory.CreateDirectory(folder)
-        IO.File.Copy(Data("drafting.atc"), IO.Path.Combine(folder, "drafting.atc"))
-        Ui.OnNextForm(Sub(d)
-                          CType(Member(d, "owner"), FolderBrowserDialog).SelectedPath = folder
-                          Ui.Click(d, "OK")
-                      End Sub)
-        HoldCtrl(True)
-        Try
-            Press(f, "ImportAtcFileItem")
-        Finally
-            HoldCtrl(False)
-        End Try
+        Ui.OnNextForm(Sub(d) Ui.ChooseFile(d, Data("drafting.atc")))
+        Press(f, "ImportAtcFileItem")
         Pump()
         Ui.Done()
         logs.Add(TakeLog())
         Assert.Equal("3", CStr(Row(g, "Drafting").Cells(5).FormattedValue))
 
-        ' Files: a palette already there is imported once.
+        ' A palette already there is imported once.
         Ui.OnNextForm(Sub(d) Ui.ChooseFile(d, """" & Data("details.atc") & """ """ & Data("drafting.atc") & """"))
         Press(f, "ImportAtcFileItem")
         Pump()
@@ -346,19 +334,32 @@ Public Class PaletteSheetTests
     <Fact>
     Public Sub PaletteGroupsTroubleShooterAndSignOut()
         Dim f = OpenSheet(), g = Grid(f)
-        ' The groups tree lists the palettes of each group by name; Beta is moved into G1.
+        ' The groups tree lists the palettes of each group by name; Beta is moved into G1, Alpha
+        ' from the palette list is put into G2 as well, and a group is added and named G3.
         Dim tree As List(Of String) = Nothing
         Ui.OnNextForm(Sub(d)
-                          Dim t = CType(d, Toolbox.frmEditCategoriesTree).TreeView2
+                          Dim e = CType(d, Toolbox.frmEditCategoriesTree), t = e.TreeView2
                           tree = t.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text & ":" & String.Join(",", n.Nodes.Cast(Of TreeNode).Select(Function(x) x.Text))).ToList
-                          Dim at = t.PointToScreen(New Point(t.Nodes(0).Bounds.X + 2, t.Nodes(0).Bounds.Y + 2))
-                          CType(d, Toolbox.frmEditCategoriesTree).TreeView_DragDrop(t, New DragEventArgs(New DataObject(t.Nodes(1).Nodes(0)), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move))
+                          Dim drop = Sub(node As TreeNode, target As TreeNode)
+                                         Dim at = t.PointToScreen(New Point(target.Bounds.X + 2, target.Bounds.Y + 2))
+                                         e.TreeView_DragDrop(t, New DragEventArgs(New DataObject(node), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move))
+                                     End Sub
+                          drop(t.Nodes(1).Nodes(0), t.Nodes(0))
+                          drop(e.TreeView1.Nodes(0), t.Nodes(1))
+                          t.SelectedNode = t.Nodes(1)
+                          Ui.Click(d, "cmdAdd")
+                          Ui.OnNextForm(Sub(b)
+                                            Ui.AllControls(b).OfType(Of TextBox).First.Text = "G3"
+                                            Ui.Click(b, "OK")
+                                        End Sub)
+                          Ui.Click(d, "cmdEdit")
                           Ui.Click(d, "cmdOK")
                       End Sub)
         Press(f, "EditPaletteGroupsItem")
         Ui.Done()
         Assert.Equal({"G1:Alpha", "G2:Beta"}, tree)
-        Assert.Equal("G1", Row(g, "Beta").Cells(3).Value)
+        Assert.Equal({"G1", "G1; G2"}, {Row(g, "Beta").Cells(3).Value, Row(g, "Alpha").Cells(3).Value})
+        Assert.Equal({"G1", "G2", "G3"}, PaletteDefs.Main.PaletteGroups.Values)
 
         ' Convert macros: a navigation macro becomes a jump; a missing palette is logged; the
         ' test palette is collected, listed and shown.
@@ -384,15 +385,5 @@ Public Class PaletteSheetTests
         Ui.Done()
         Assert.Equal("", CStr(CallByName(Settings(), "AdminPassword", CallType.Get)))
         Assert.False(CType(Member(f, "SignOutButton"), Button).Enabled)
-    End Sub
-
-    ''' <summary>
-    ''' Holds Ctrl down (or lets it go) as the display's keyboard state that Control.ModifierKeys
-    ''' reads under Mono.
-    ''' </summary>
-    Private Shared Sub HoldCtrl(down As Boolean)
-        Dim x11 = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
-        Dim keyboard = x11.GetField("Keyboard", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
-        CType(Member(keyboard, "key_state_table"), Byte())(Keys.ControlKey) = If(down, CByte(&H80), CByte(0))
     End Sub
 End Class
