@@ -69,12 +69,13 @@ Namespace FENROTOR_World_Menu_Builder1
             Me.Control = control
             mPanel = panel
             mWrap = wrap
+            ' A label keeps the width that the panel gives it.
+            If mWrap AndAlso Label IsNot Nothing Then Label.AutoSize = False
         End Sub
 
         Public Sub TriggerResize()
             If Control.Width <= 0 Then Control.Width = Math.Max(1, mPanel.ClientSize.Width - Control.Left)
             If Not mWrap Then Exit Sub
-            If Label IsNot Nothing Then Label.AutoSize = False
             Dim height = Control.MinimumSize.Height
             If Control.Text <> "" Then
                 Dim img = Button?.Image

@@ -62,6 +62,13 @@ Public Class PaletteTests
         Return view
     End Function
 
+    ''' <summary>The add-in's user settings (My.Settings), where the editor keeps the view mode.</summary>
+    Private Shared ReadOnly Property Settings As Object
+        Get
+            Return GetType(StartUp).Assembly.GetType("My.MySettings").GetProperty("Default").GetValue(Nothing)
+        End Get
+    End Property
+
     Private Shared Function Items(view As PaletteView) As List(Of Control)
         Return view.m.pnButtons.Controls.Cast(Of Control).ToList
     End Function
@@ -128,7 +135,13 @@ Public Class PaletteTests
         Defs.HomePalette = home
         Dim ref = home.CreatePaletteRef()
         ref.CustomCommandList.mRefs.Add(New CommandRef(line) With {.Name = "My line"})
+        ' The palette shows the view mode chosen in the editor, again after a reload.
+        Settings.ViewMode = ucPaletteControl.ViewMode.MediumIcon
         Dim view = OpenPalette()
+        Assert.Equal(ucPaletteControl.ViewMode.MediumIcon, view.m.CurrentViewMode)
+        Settings.ViewMode = ucPaletteControl.ViewMode.LargeIconWidthDesc
+        PaletteDefs.Main.Reload()
+        Assert.Equal(ucPaletteControl.ViewMode.LargeIconWidthDesc, view.m.CurrentViewMode)
 
         Assert.Equal({"Home", "Everyday tools"}, {view.m.lbName.Text, view.m.lbDescription.Text})
         Assert.True(view.m.lbDescription.Visible)
@@ -170,9 +183,11 @@ Public Class PaletteTests
         Host.OpenDrawing(Nothing)
         Dim home As New PaletteDef("Home", Defs)
         Dim details As New PaletteDef("Details", Defs)
+        details.AddLabel("Notes")
         details.AddCommand(New CommandDef("Detail", Defs.Commands))
         home.AddCommand(New CommandDef("Stay", Defs.Commands))
-        home.AddCommand(New CommandDef("Go", Defs.Commands) With {.JumpToPalette = details})
+        ' The jump goes to a reference, found once the data file is loaded again.
+        home.AddCommand(New CommandDef("Go", Defs.Commands) With {.JumpToPalette = details.CreatePaletteRef()})
         Defs.HomePalette = home
         Dim view = OpenPalette()
 
@@ -181,8 +196,10 @@ Public Class PaletteTests
         Assert.Equal("Home", view.m._palette.Name)
         Click(view, "Go")
         RunPosted()
-        Assert.Equal("Details", view.m._palette.Name)
-        Assert.Equal("Detail", Items(view).Single.Text)
+        Assert.IsType(Of PaletteRef)(view.m._palette)
+        Assert.Equal({"Notes", "Detail"}, Items(view).Select(Function(c) c.Text))
+        ' The label takes the width that the panel gives its items.
+        Assert.Equal(view.m.pnButtons.Width - 40, Items(view)(0).Width)
     End Sub
 
     <Fact>

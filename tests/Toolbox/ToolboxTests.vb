@@ -88,6 +88,7 @@ Public Class ToolboxTests
     <Fact>
     Public Sub MessageBoxX_CollectsWhileLocked_ShowsAtOnceOrOnRelease_ClearDrops_LockTrueShowsLog()
         MessageBoxX.Clear()
+        MessageBoxX.Title = "Box"
         Dim seen As New List(Of String)
         Dim answer As Action(Of Form) = Sub(m)
                                             seen.Add(m.Text & ":" & MessageText(m))
@@ -114,7 +115,7 @@ Public Class ToolboxTests
         MessageBoxX.Release(Nothing)
         Application.DoEvents()
         guard.Dispose()
-        Assert.Equal({":now", "Import:one" & vbCrLf & "two"}, seen)
+        Assert.Equal({"Box:now", "Import:one" & vbCrLf & "two"}, seen)
 
         MessageBoxX.Lock(True)
         MessageBoxX.mLogTexts.Add("Import", "", True).Status = "2 files"

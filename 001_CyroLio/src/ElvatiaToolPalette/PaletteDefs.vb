@@ -397,7 +397,7 @@ Namespace ElvatiaToolPalette
 
             If _palette.PalDefKey <> Nothing Then
                 AddOrUpdateCachedPalette(_palette.PalDefKey)
-                palette_temp = New PaletteRef(_palette.Name, Me(_palette.PalDefKey), _palette.Key)
+                palette_temp = If(Me.Contains(_palette.Key), Me(_palette.Key), New PaletteRef(_palette.Name, Me(_palette.PalDefKey), _palette.Key))
             Else
                 Try
                     ' If construction fails, the palette already held under that key is reused, so

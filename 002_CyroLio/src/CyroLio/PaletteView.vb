@@ -22,7 +22,8 @@ Namespace CyroLio
         End Sub
 
         ''' <summary>
-        ''' Shows the home palette now and again each time the palettes are reloaded.
+        ''' Shows the home palette, in the view mode chosen in the editor, now and again each time
+        ''' the palettes are reloaded.
         ''' </summary>
         Public Sub SetupLaoyout(pal As PaletteSet)
             AddHandler ElvatiaToolPalette.PaletteDefs.Main.Reloaded, AddressOf ShowHomePalette
@@ -30,6 +31,7 @@ Namespace CyroLio
         End Sub
 
         Private Sub ShowHomePalette()
+            m.CurrentViewMode = CType(Global.My.Settings.ViewMode, ucPaletteControl.ViewMode)
             m.ShowPalette(ElvatiaToolPalette.PaletteDefs.Main.HomePalette)
         End Sub
 
