@@ -150,6 +150,11 @@ Public Class CommandSheetTests
     Public Sub AReferenceOverridesTheCellsUnlockedAndKeepsTheLockedOnes()
         Dim defs = NewData()
         Dim ref = CType(defs.First(Function(p) Not p.IsPaletteDefinition), PaletteRef)
+        With Cmd(defs, "Wall")
+            .InsertBlock = New cmdInsertBlock With {.BlockName = "Door"}
+            .InsertHatch = New cmdInsertHatch With {.PatternName = "ANSI31"}
+            .SetupProps = New cmdSetUpProps With {.Layer = "Walls"}
+        End With
         Using OnSheet(Sub(f, g)
                           Dim w = Row(g, "Wall")
                           Assert.True(g.Rows(w).Cells(Col(g, Prop.MacroScript)).ReadOnly)
@@ -174,6 +179,10 @@ Public Class CommandSheetTests
         Assert.True(wall.LockDescription)
         Assert.Equal(wall.Lock, Assert.Single(ref.PaletteDefOrg.CustomCommandList.mRefs).Lock)
         Assert.Equal("LINE", Cmd(defs, "Wall").MacroScript)
+        ' The locked cells, empty on the reference's row, leave the definition's settings alone.
+        With Cmd(defs, "Wall")
+            Assert.Equal({"Door", "ANSI31", "Walls"}, {.InsertBlock.BlockName, .InsertHatch.PatternName, .SetupProps.Layer})
+        End With
     End Sub
 
     <Fact>

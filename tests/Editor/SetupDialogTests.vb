@@ -112,7 +112,13 @@ Public Class SetupDialogTests
                           End Sub,
                           Sub(f)
                               combo(f, "cbLinetype").SelectedIndex = 0
-                              Using Ui.OnNextForm(Sub(c) Ui.Click(c, "OK"))
+                              Using Ui.OnNextForm(Sub(c)
+                                                      Dim blue = Ui.AllControls(c).OfType(Of TextBox).Last
+                                                      ' Mono's dialog takes a typed value only after a key press.
+                                                      blue.GetType.GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(blue, {New KeyPressEventArgs("5"c)})
+                                                      blue.Text = "255"
+                                                      Ui.Click(c, "OK")
+                                                  End Sub)
                                   Ui.Click(f, "cmdColor")
                               End Using
                               Ui.Click(f, "cmdOK")
@@ -122,7 +128,8 @@ Public Class SetupDialogTests
         Assert.Equal({"Walls", Nothing}, {props.Layer, props.LineType})
         Assert.Equal(CInt(Autodesk.AutoCAD.DatabaseServices.LineWeight.ByLayer), props.LineWeight)
         Assert.Equal(2.0, props.LinetypeScale)
-        Assert.Equal(AcadDrawingSource.ColorToString(Autodesk.AutoCAD.Colors.Color.FromRgb(0, 0, 0)), props.Color)
+        ' The RGB colour picked is read back as the same colour.
+        Assert.Equal("0,0,255", AcadDrawingSource.ColorFromString(props.Color).ToString)
     End Sub
 
     <Fact>

@@ -271,8 +271,9 @@ Public Class AcadDrawingSource
     End Function
 
     ''' <summary>
-    ''' ACI colours are written as the bare index, so index 1 gives "1". Other colours use
-    ''' Color.ToString.
+    ''' ACI colours are written as the bare index, so index 1 gives "1". ByLayer and ByBlock use
+    ''' Color.ToString. RGB colours are written as ColorFromString reads them: the marker, then
+    ''' red, green and blue joined by the separator.
     ''' </summary>
     Public Shared Function ColorToString(ByVal mcolor As Color) As String
         ' use autocads equivalent.
@@ -280,8 +281,10 @@ Public Class AcadDrawingSource
             Return Nothing
         ElseIf mcolor.IsByAci Then
             Return mcolor.ColorIndex.ToString
-        Else
+        ElseIf mcolor.IsByLayer OrElse mcolor.IsByBlock Then
             Return mcolor.ToString
+        Else
+            Return StringTable.GetString47() & String.Join(StringTable.GetString16(), mcolor.ColorValue.R, mcolor.ColorValue.G, mcolor.ColorValue.B)
         End If
     End Function
 

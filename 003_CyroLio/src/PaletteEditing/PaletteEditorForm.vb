@@ -751,26 +751,24 @@ Friend Class PaletteEditorForm
                             tCmdRef.MacroScript = tRefCellValue
 
                         Case CommandRef.CmdDefPropName.InsertBlock
-                            ' A Nothing cell is passed as EmptyString. The object is created on
-                            ' demand so FromString always has a target.
+                            ' A Nothing cell is passed as EmptyString. Each of the three settings
+                            ' is read into a new object and set, so the definition's own object,
+                            ' which the getter returns for a locked or not overridden field, is
+                            ' never changed.
                             If tRefCellValue Is Nothing Then tRefCellValue = EmptyString
 
                             ' Set menuCommand data
-                            If tCmdRef.InsertBlock Is Nothing Then
-                                tCmdRef.InsertBlock = New cmdInsertBlock
-                            End If
-
-                            If tCmdRef.InsertBlock IsNot Nothing Then tCmdRef.InsertBlock.FromString(tRefCellValue)
+                            Dim tInsertBlock As New cmdInsertBlock
+                            tInsertBlock.FromString(tRefCellValue)
+                            tCmdRef.InsertBlock = tInsertBlock
 
                         Case CommandRef.CmdDefPropName.InsertHatch
                             If tRefCellValue Is Nothing Then tRefCellValue = EmptyString
 
                             ' Set menuCommand data
-                            If tCmdRef.InsertHatch Is Nothing Then
-                                tCmdRef.InsertHatch = New cmdInsertHatch
-                            End If
-
-                            If tCmdRef.InsertHatch IsNot Nothing Then tCmdRef.InsertHatch.FromString(tRefCellValue)
+                            Dim tInsertHatch As New cmdInsertHatch
+                            tInsertHatch.FromString(tRefCellValue)
+                            tCmdRef.InsertHatch = tInsertHatch
 
 
                         Case CommandRef.CmdDefPropName.SetupProps
@@ -778,11 +776,9 @@ Friend Class PaletteEditorForm
                             If tRefCellValue Is Nothing Then tRefCellValue = EmptyString
 
                             ' Set menuCommand data
-                            If tCmdRef.SetupProps Is Nothing Then
-                                tCmdRef.SetupProps = New cmdSetUpProps
-                            End If
-
-                            If tCmdRef.SetupProps IsNot Nothing Then tCmdRef.SetupProps.FromString(tRefCellValue)
+                            Dim tSetUpProps As New cmdSetUpProps
+                            tSetUpProps.FromString(tRefCellValue)
+                            tCmdRef.SetupProps = tSetUpProps
 
                         Case CommandRef.CmdDefPropName.SetVariables
                             ' Set menuCommand data
