@@ -63,7 +63,7 @@ Friend Module Ui
     ''' can hang it).
     ''' </summary>
     Sub ChooseFile(ByVal f As Form, ByVal name As String)
-        Listed()
+        Pump(500)
         AllControls(f).OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = name
         Click(f, "Open")
     End Sub
@@ -72,12 +72,15 @@ Friend Module Ui
     ''' Clicks the file of that name in a file dialog's list, once the dialog has listed its folder.
     ''' </summary>
     Sub ClickListedFile(ByVal f As Form, ByVal name As String)
-        Listed()
+        Pump(500)
         AllControls(f).OfType(Of ListView).First().Items.Cast(Of ListViewItem).First(Function(i) i.Text = name).Selected = True
     End Sub
 
-    Private Sub Listed()
-        Dim till = Now.AddMilliseconds(500)
+    ''' <summary>
+    ''' Lets the windows work for a moment (a file dialog listing its folder, modeless windows, timers).
+    ''' </summary>
+    Sub Pump(Optional ByVal milliseconds As Integer = 300)
+        Dim till = Now.AddMilliseconds(milliseconds)
         While Now < till
             Application.DoEvents()
             Threading.Thread.Sleep(10)

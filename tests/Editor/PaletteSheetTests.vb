@@ -78,17 +78,6 @@ Public Class PaletteSheetTests
         CallByName(Member(o, name), "PerformClick", CallType.Method)
     End Sub
 
-    ''' <summary>
-    ''' Lets the windows work for a moment (modeless windows, timers).
-    ''' </summary>
-    Private Shared Sub Pump()
-        Dim until = Now.AddMilliseconds(300)
-        While Now < until
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-    End Sub
-
     Private Shared Function Grid(f As Form) As DataGridView
         Return CType(Member(f, "Grid"), DataGridView)
     End Function
