@@ -385,30 +385,32 @@ Public Class Categories
 		Return vls
 	End Function
 	Public Shared Function Edit(ByVal sNames As Categories, ByVal Title As String, Optional ByVal descxs As List(Of String) = Nothing, Optional ByVal ParentForm As Form = Nothing) As Boolean
-		Dim itxm As New frmEditCategories With {.Owner = ParentForm, .Text = StringTable.GetString12() + sNames.Title}
-		' The dialog edits a clone, and the original changes only when the result is OK. Any other
-		' result returns False.
-		Dim ni = sNames.Clone()
-		itxm.Edit(ni, Title, descxs)
-		If itxm.DialogResult = DialogResult.OK Then
-			sNames.CloneApply(ni)
-			Return True
-		End If
+		Using itxm As New frmEditCategories With {.Owner = ParentForm, .Text = StringTable.GetString12() + sNames.Title}
+			' The dialog edits a clone, and the original changes only when the result is OK. Any other
+			' result returns False.
+			Dim ni = sNames.Clone()
+			itxm.Edit(ni, Title, descxs)
+			If itxm.DialogResult = DialogResult.OK Then
+				sNames.CloneApply(ni)
+				Return True
+			End If
+		End Using
 	End Function
 	Public Shared Function Edit(ByVal sNamesValue As CategoriesTag, ByVal Title As String, Optional ByVal ParentForm As Form = Nothing, Optional EnableAddorDelete As Boolean = False, Optional EnableEdit As Boolean = False, Optional ByVal descxs As List(Of String) = Nothing) As Boolean
-		Dim itxm As New frmEditCategories
-		If Title = StringTable.GetString00() Then
-			Title = StringTable.GetString12() + sNamesValue.Parent.Title
-		End If
-		itxm.Owner = ParentForm
-		Dim ni = sNamesValue.Clone()
-		If itxm.Edit(ni, Title, EnableAddorDelete, EnableEdit, descxs) = DialogResult.OK Then
-			' Applies the parent first so the edited keys exist there. Add would otherwise ignore
-			' them.
-			sNamesValue.Parent.CloneApply(ni.Parent)
-			sNamesValue.SetKeys(ni.Keys)
-			Return True
-		End If
+		Using itxm As New frmEditCategories
+			If Title = StringTable.GetString00() Then
+				Title = StringTable.GetString12() + sNamesValue.Parent.Title
+			End If
+			itxm.Owner = ParentForm
+			Dim ni = sNamesValue.Clone()
+			If itxm.Edit(ni, Title, EnableAddorDelete, EnableEdit, descxs) = DialogResult.OK Then
+				' Applies the parent first so the edited keys exist there. Add would otherwise ignore
+				' them.
+				sNamesValue.Parent.CloneApply(ni.Parent)
+				sNamesValue.SetKeys(ni.Keys)
+				Return True
+			End If
+		End Using
 	End Function
 End Class
 ''' <summary>
@@ -426,7 +428,7 @@ Public Class CategoriesTag
 		Me.Keys = New List(Of Integer)
 		Me.Multi = multi
 		Me.Owner = Owner
-		' These handlers keep the tag reachable for as long as its parent is.
+		' These handlers keep the tag reachable for as long as its parent is, until it is disposed.
 		AddHandler Me.Parent.Modify, AddressOf ParentModify
 		AddHandler Me.Parent.ModifyAll, AddressOf ParentModifyAll
 	End Sub
@@ -529,6 +531,8 @@ Public Class CategoriesTag
 		If Not Me.disposedValue Then
 			If disposing Then
 				Me.Parent.NamesValue_Dispose(Me)
+				RemoveHandler Me.Parent.Modify, AddressOf ParentModify
+				RemoveHandler Me.Parent.ModifyAll, AddressOf ParentModifyAll
 			End If
 		End If
 		Me.disposedValue = True

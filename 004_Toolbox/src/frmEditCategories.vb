@@ -49,8 +49,8 @@ Friend Class frmEditCategories
 
 
         ' This replaces the visibility set in the CategoriesTag overload. Checkboxes show only
-        ' when a value is being picked.
-        Me.dcolCheckbox.Visible = Not mNamesValue Is Nothing
+        ' when a value that may hold several keys is being picked.
+        Me.dcolCheckbox.Visible = Not mNamesValue Is Nothing AndAlso mNamesValue.Multi
         If Not mNamesValue Is Nothing Then
             ' Keys that have no row in the grid are skipped.
             For Each key As Integer In mNamesValue.Keys

@@ -31,7 +31,9 @@ Public Class frmEditCategoriesTree
 
         If Not mNoEdit Then
             ' These handlers are attached only when editing is allowed, so NoEdit mode never
-            ' re-enables Edit.
+            ' re-enables Edit. A form shown again keeps them once.
+            RemoveHandler Me.TreeView2.KeyDown, AddressOf TreeView2_KeyDown
+            RemoveHandler Me.TreeView2.AfterSelect, AddressOf TreeView2_AfterSelect
             AddHandler Me.TreeView2.KeyDown, AddressOf TreeView2_KeyDown
             AddHandler Me.TreeView2.AfterSelect, AddressOf TreeView2_AfterSelect
         End If
@@ -316,7 +318,7 @@ Public Class frmEditCategoriesTree
             AddCommand.Enabled = mActiveTreeView Is TreeView2
             DeleteCommand.Enabled = AddCommand.Enabled
             EditCommand.Enabled = AddCommand.Enabled
-            TreeView2_AfterSelect(TreeView2, Nothing)
+            If AddCommand.Enabled Then TreeView2_AfterSelect(TreeView2, Nothing)
         End If
     End Sub
     Private Sub TreeView2_AfterSelect(ByVal eventSender As Object, ByVal eventArgs As System.Windows.Forms.TreeViewEventArgs)

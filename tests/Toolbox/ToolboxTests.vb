@@ -15,7 +15,7 @@ Public Class ToolboxTests
     Public Sub EditCategoriesTag_RefusesBadNames_ChangesOnlyOnOK()
         Dim defs As New PaletteDefs(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName()))
         Dim walls = defs.PaletteGroups.Add("Walls"), doors = defs.PaletteGroups.Add("Doors"), roofs = defs.PaletteGroups.Add("Roofs")
-        Dim tag = New PaletteDef("Plan", defs).Group
+        Dim plan = New PaletteDef("Plan", defs), tag = plan.Group
         tag.Add(walls)
         Dim refused As New List(Of String)
         For Each button In {"cmdCancel", "cmdOK"}
@@ -43,11 +43,45 @@ Public Class ToolboxTests
             Done()
             Dim kept = button = "cmdOK"
             Assert.Equal(If(kept, {"Category 1", "Walls", "Windows"}, {"Doors", "Roofs", "Walls"}), defs.PaletteGroups.Values.OrderBy(Function(v) v))
-            Assert.Equal(If(kept, {"Windows", "Category 1"}, {"Walls"}), tag.Values)
+            Assert.Equal(If(kept, {"Windows", "Category 1"}, {"Walls"}), plan.Group.Values)
         Next
         Assert.Equal("glass", defs.PaletteGroups.Description(doors))
         Assert.Equal(4, refused.Count)
         Assert.All(refused, Sub(m) Assert.Equal("Duplicate or empty entry is not allowed", m))
+
+        ' A tag that holds one key shows no checkboxes and takes the picked row.
+        Dim one As New CategoriesTag(defs.PaletteGroups, False)
+        one.Add(walls)
+        OnNextForm(Sub(f)
+                       Dim g = Find(Of DataGridView)(f, "DataGridView1")
+                       g.ClearSelection()
+                       RowOf(g, doors).Selected = True
+                       Click(f, "cmdOK")
+                   End Sub)
+        Assert.True(Categories.Edit(one, "Groups"))
+        Done()
+        Assert.Equal({"Windows"}, one.Values)
+    End Sub
+
+    ''' <summary>
+    ''' The groups tree shown again by the same form: one key press adds one group.
+    ''' </summary>
+    <Fact>
+    Public Sub EditCategoriesTree_ShownAgain_OneKeyOneGroup()
+        Dim defs As New PaletteDefs(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName()))
+        defs.PaletteGroups.Add("Walls")
+        Dim tree As New frmEditCategoriesTree(), counts As New List(Of Integer)
+        tree.SetupSelection(Nothing, 0)
+        For i = 1 To 2
+            OnNextForm(Sub(f)
+                           tree.TreeView2.GetType.GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tree.TreeView2, {New KeyEventArgs(Keys.Insert)})
+                           counts.Add(tree.TreeView2.Nodes.Count)
+                           Click(f, "cmdCancel")
+                       End Sub)
+            tree.EditCategories(defs.PaletteGroups, defs, "Groups", "palettes", "groups")
+            Done()
+        Next
+        Assert.Equal({2, 2}, counts)
     End Sub
 
     <Fact>
