@@ -69,6 +69,9 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Sub UpgradeOpen()
         End Sub
 
+        ''' <summary>The stand-in keeps no open modes, so an object never counts as open for write.</summary>
+        Public ReadOnly Property IsWriteEnabled As Boolean
+
         ''' <summary>A copy of this object for another database.</summary>
         Friend Overridable Function CloneTo(db As Database) As DBObject
             Dim c = CType(MemberwiseClone(), DBObject)

@@ -136,6 +136,14 @@ Public Class AddInTests
     Public Sub PaletteStaysClosedWithoutLicence()
         Assert.True(md_Commands_2.ValidCadVersion(25.1))
         Assert.False(md_Commands_2.ValidCadVersion(24.0))
+        ' Also where a comma is the decimal separator and a period groups thousands.
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.True(md_Commands_2.ValidCadVersion(25.1))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
         Run("FENROTORToolPalettes")
         Assert.Null(Friendly("CyroLio.ElvatiaToolPalette.md_Commands_2", "MainPalette"))
     End Sub

@@ -333,6 +333,7 @@ Public Class PaletteTests
         Try
             Assert.Equal(0.02, Val(AcadDrawingSource.LineWeightToString(LineWeight.LineWeight050)))
             Assert.Equal(LineWeight.LineWeight050, AcadDrawingSource.LineWeightFromString(AcadDrawingSource.LineWeightToString(LineWeight.LineWeight050)))
+            Assert.Equal(LineWeight.LineWeight000, AcadDrawingSource.LineWeightFromString(AcadDrawingSource.LineWeightToString(LineWeight.LineWeight000)))
         Finally
             A.SetSystemVariable("LWUNITS", 1)
         End Try
@@ -354,7 +355,7 @@ Public Class PaletteTests
         Drawing("d.txt", True, "LAYER Walls", "STYLE Notes")
         Dim home As New PaletteDef("Home", Defs)
         home.AddCommand(New CommandDef("Vars", Defs.Commands) With {.MacroScript = "_TEXT",
-            .SetVariables = "USERI1=5" & vbCr & "NOSUCHVAR=1" & vbCr & "USERS1=abc",
+            .SetVariables = "USERI1=5" & vbCr & "NOSUCHVAR=1" & vbCr & "USERI2" & vbCr & "USERS1=abc" & vbCrLf,
             .SetupProps = New cmdSetUpProps With {.Layer = "Walls", .TextStyle = "Notes"}})
         home.AddCommand(New CommandDef("Styles", Defs.Commands) With {.MacroScript = "_TEXT",
             .SetupProps = New cmdSetUpProps With {.Color = "3", .Layer = "Walls", .MLeaderStyle = "NoSuchLeader", .TableStyle = "NoSuchTable"}})
@@ -362,13 +363,15 @@ Public Class PaletteTests
         Defs.HomePalette = home
         Dim view = OpenPalette()
 
-        ' An unknown variable is reported when the command is done; the other lines are sent.
+        ' An unknown variable or a line without "=" is reported when the command is done; the
+        ' other lines are sent.
         Click(view, "Vars")
         Assert.Equal({"Walls", "Notes"}, {"CLAYER", "TEXTSTYLE"}.Select(AddressOf Var))
         Dim posted = RunPosted()
-        Assert.Contains("NOSUCHVAR", Box)
+        InOrder(Box, "NOSUCHVAR", "USERI2")
         InOrder(posted, "USERI1", "USERS1")
         Assert.DoesNotContain("NOSUCHVAR", posted)
+        Assert.DoesNotContain("USERI2", posted)
 
         ' Missing styles are reported on the command line; the other properties apply.
         InOrder(Click(view, "Styles"), "NoSuchLeader", "NoSuchTable")
@@ -380,6 +383,13 @@ Public Class PaletteTests
         Assert.Contains("lost.txt", Click(view, "Lost", "1,1"))
         Assert.Empty(Inserted)
         RunPosted()
+
+        ' With no drawing open the command fails; the palette still takes clicks afterwards.
+        Dim doc = A.DocumentManager.MdiActiveDocument
+        A.DocumentManager.MdiActiveDocument = Nothing
+        Assert.ThrowsAny(Of Exception)(Sub() Click(view, "Lost"))
+        A.DocumentManager.MdiActiveDocument = doc
+        Assert.True(view.m.Enabled)
     End Sub
 
     <Fact>

@@ -175,6 +175,8 @@ Public Class AcadDrawingSource
                 ' LineWeightToString. For example, "0.010" gives 10, which is LineWeight025; any
                 ' other value gives -100.
                 Select Case lineW * 1000
+                    Case 0
+                        Return LineWeight.LineWeight000
                     Case 2
                         Return LineWeight.LineWeight005
                     Case 4

@@ -57,7 +57,7 @@ Public Class PanelOfButtoAutoWrap
             Else
                 list.Insert(index, j)
             End If
-        Catch : End Try
+        Catch : list.Add(j) : End Try 'set last if the index is past the end of list
 
         'set focus manually?
         Dim sender As Button = TryCast(button, Button)

@@ -171,8 +171,8 @@ Public Class ucPaletteControl
 
     ''' <summary>
     ''' Applies SetVariables, not a drawing file. The lines are split on CR alone. A CRLF line keeps
-    ''' its leading LF, which Trim removes; for example, "A=1\r\nB=2" gives "A=1" and "\nB=2". Each
-    ''' line must contain the separator, because the split runs outside the Try.
+    ''' its leading LF, which Trim removes; for example, "A=1\r\nB=2" gives "A=1" and "\nB=2". An
+    ''' empty line is skipped, and a line without the separator is reported like an unknown name.
     ''' </summary>
     Private Shared Sub insertDWGFl(cmdRef As ElvatiaToolPalette.CommandRef, drjtbw As AcadDrawing, tr As Transaction)
         If cmdRef.SetVariables <> StringTable.GetString27() Then
@@ -180,11 +180,11 @@ Public Class ucPaletteControl
             Commons1.ThisEditor.WriteMessage(StringTable.GetString150())
             Dim spponti As Integer
             For Each nf As String In srcFls
-
+                If nf.Trim = StringTable.GetString27() Then Continue For
                 spponti = nf.IndexOf(StringTable.GetString151())
-                Dim np As String = nf.Substring(0, spponti).Trim
-                Dim nv As String = nf.Substring(spponti + 1).Trim
                 Try
+                    Dim np As String = nf.Substring(0, spponti).Trim
+                    Dim nv As String = nf.Substring(spponti + 1).Trim
                     ' The variable's current value decides the quoting. String-typed variables get
                     ' StringTable.GetString44 on both sides, and other types are sent as written.
                     ' An unknown variable name throws here and is reported for that line only.
@@ -419,7 +419,7 @@ Public Class ucPaletteControl
             Try
                 Dim ltr As LayerTableRecord = tr.GetObject(id, OpenMode.ForRead)
                 If ltr.Name.ToLower Like ln Then
-                    ltr.UpgradeOpen()
+                    If Not ltr.IsWriteEnabled Then ltr.UpgradeOpen()
                     lyrs.Add(ltr)
                 End If
             Catch
@@ -558,33 +558,35 @@ Public Class ucPaletteControl
         Dim pp As Point3d
         Dim acedParDocDat As PromptPointResult = Commons1.ThisEditor.GetPoint(StringTable.GetString192() & blkName & StringTable.GetString137())
 
-        If acedParDocDat.Status = PromptStatus.OK Then
-            pp = acedParDocDat.Value
-            ' GetPoint returns UCS coordinates, and the insertion expects WCS.
-            pp = Commons2.ToWCS(pp)
+        Try
+            If acedParDocDat.Status = PromptStatus.OK Then
+                pp = acedParDocDat.Value
+                ' GetPoint returns UCS coordinates, and the insertion expects WCS.
+                pp = Commons2.ToWCS(pp)
 
-            If blkPath = StringTable.GetString27() Then
-                acControl.InsertBlock(blkName, pp, scale, rotation, OpenMode.ForRead, False)
-            ElseIf blkName = StringTable.GetString27() Then
-                acControl.InsertBlock(blkPath, pp, scale, rotation, OpenMode.ForRead, False)
-            Else
-                dbExt = Commons1.OpenDwgAsHiddenDatabase(blkPath, acDocExt)
-                If acDocExt IsNot Nothing Then
-
-                    Using acDocExt.LockDocument
-                        acControl.InsertBlock(blkName, dbExt, pp, scale, rotation)
-                    End Using
-
+                If blkPath = StringTable.GetString27() Then
+                    acControl.InsertBlock(blkName, pp, scale, rotation, OpenMode.ForRead, False)
+                ElseIf blkName = StringTable.GetString27() Then
+                    acControl.InsertBlock(blkPath, pp, scale, rotation, OpenMode.ForRead, False)
                 Else
+                    dbExt = Commons1.OpenDwgAsHiddenDatabase(blkPath, acDocExt)
+                    If acDocExt IsNot Nothing Then
 
-                    acControl.InsertBlock(blkName, dbExt, pp, scale, rotation)
+                        Using acDocExt.LockDocument
+                            acControl.InsertBlock(blkName, dbExt, pp, scale, rotation)
+                        End Using
+
+                    Else
+
+                        acControl.InsertBlock(blkName, dbExt, pp, scale, rotation)
+                    End If
                 End If
             End If
-        End If
-
-        ' The external database is disposed only when no Document owns it. A database opened as a
-        ' document is left to that document.
-        If dbExt IsNot Nothing AndAlso acDocExt Is Nothing Then dbExt.Dispose()
+        Finally
+            ' The external database is disposed only when no Document owns it. A database opened as a
+            ' document is left to that document.
+            If dbExt IsNot Nothing AndAlso acDocExt Is Nothing Then dbExt.Dispose()
+        End Try
     End Sub
 
 
@@ -657,7 +659,7 @@ Public Class ucPaletteControl
             mEdit = value
             pnEditButtons.Visible = mEdit
             If PanelButtonWr IsNot Nothing Then
-                PanelButtonWr.Editmode = True
+                PanelButtonWr.Editmode = value
             End If
             ' Turning edit mode on forces MediumIconWidthDesc. Turning it off leaves the view mode
             ' as it is.
@@ -949,8 +951,11 @@ Public Class ucPaletteControl
         ' Disabled while running so a second click cannot start another run before this one
         ' returns.
         Me.Enabled = False
-        RunCommand(cmdDef, cmdRef)
-        Me.Enabled = True
+        Try
+            RunCommand(cmdDef, cmdRef)
+        Finally
+            Me.Enabled = True
+        End Try
     End Sub
 #End Region
 

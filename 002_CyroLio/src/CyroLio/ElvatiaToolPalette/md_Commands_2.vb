@@ -29,7 +29,7 @@ Namespace CyroLio.ElvatiaToolPalette
             Dim ver = Autodesk.AutoCAD.ApplicationServices.Core.Application.GetSystemVariable("ACADVER")
             If ver IsNot Nothing Then
                 Dim val As Double
-                If Double.TryParse(ver.ToString.Substring(0, 4), val) Then
+                If Double.TryParse(ver.ToString.Substring(0, 4), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, val) Then
                     If val <= maxversion Then
                         vaild = True
                     End If
@@ -314,6 +314,7 @@ Namespace CyroLio.ElvatiaToolPalette
                         Dim selectitem As Integer = word.IndexOf(item)
                         Dim s = formulaText.Substring(selectitem, item.Length)
                         formulaText = formulaText.Replace(s, alias1)
+                        word = formulaText.ToUpper
                     End If
                 End If
             Next
