@@ -10,18 +10,25 @@ Imports Prop = CyroLio.ElvatiaToolPalette.CommandRef.CmdDefPropName
 Public Class SetupDialogTests
     ''' <summary>
     ''' Opens the command sheet, answers the dialog of Wall's cell with each act in turn, and closes
-    ''' the sheet with OK; returns the cell's text after each.
+    ''' the sheet with OK; returns the cell's text after each. All on a machine whose decimal
+    ''' separator is a comma.
     ''' </summary>
     Private Shared Function Setup(defs As PaletteDefs, p As Prop, dialog As String, ParamArray acts As Action(Of Form)()) As List(Of String)
         Dim cells As New List(Of String)
-        Using OnSheet(Sub(f, g)
-                          For Each act In acts
-                              cells.Add(Pick(g, "Wall", p, dialog, act))
-                          Next
-                          Ui.Click(f, "OkButton")
-                      End Sub)
-            Store("ShowCommandEditor", defs.Commands)
-        End Using
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Using OnSheet(Sub(f, g)
+                              For Each act In acts
+                                  cells.Add(Pick(g, "Wall", p, dialog, act))
+                              Next
+                              Ui.Click(f, "OkButton")
+                          End Sub)
+                Store("ShowCommandEditor", defs.Commands)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
         Ui.Done()
         Return cells
     End Function
@@ -42,20 +49,20 @@ Public Class SetupDialogTests
                               Ui.Find(Of CheckBox)(f, "CurrentDrawingCheckBox").Checked = False
                               Text(f, "SourceFileTextBox", dwg)
                               Text(f, "ScaleTextBox", "2.5")
-                              Text(f, "RotationTextBox", "90")
+                              Text(f, "RotationTextBox", "22.5")
                               Ui.Click(f, "OkButton")
                           End Sub,
                           Sub(f)
                               Assert.Equal(dwg, Ui.Find(Of TextBox)(f, "SourceFileTextBox").Text)
                               Assert.False(Ui.Find(Of Label)(f, "MissingFileLabel").Visible)
-                              Assert.Equal("2.5", Ui.Find(Of TextBox)(f, "ScaleTextBox").Text)
+                              Assert.Equal({"2.5", "22.5"}, {Ui.Find(Of TextBox)(f, "ScaleTextBox").Text, Ui.Find(Of TextBox)(f, "RotationTextBox").Text})
                               Text(f, "BlockNameTextBox", "Window")
                               Ui.Click(f, "CancelButton")
                           End Sub)
         Assert.Equal(cells(0), cells(1))
         Dim block = Cmd(defs, "Wall").InsertBlock
         Assert.Equal({"Door", dwg}, {block.BlockName, block.SourceFile})
-        Assert.Equal({2.5, 90.0}, {block.Scale, block.Rotation})
+        Assert.Equal({2.5, 22.5}, {block.Scale, block.Rotation})
     End Sub
 
     <Fact>
@@ -66,21 +73,21 @@ Public Class SetupDialogTests
                               ' An unset angle shows empty.
                               Assert.Equal("", Ui.Find(Of TextBox)(f, "txAngle").Text)
                               Text(f, "cbPatternName", "ANSI31")
-                              Text(f, "txScale", "2")
-                              Text(f, "txAngle", "45")
+                              Text(f, "txScale", "2.5")
+                              Text(f, "txAngle", "22.5")
                               Text(f, "txSpacing", "0.5")
                               Ui.Click(f, "cmdOK")
                           End Sub,
                           Sub(f)
                               Assert.Equal("ANSI31", Ui.Find(Of ComboBox)(f, "cbPatternName").Text)
-                              Assert.Equal("45", Ui.Find(Of TextBox)(f, "txAngle").Text)
+                              Assert.Equal({"2.5", "22.5", "0.5"}, {"txScale", "txAngle", "txSpacing"}.Select(Function(n) Ui.Find(Of TextBox)(f, n).Text))
                               Text(f, "txAngle", "")
                               Ui.Click(f, "cmdCancel")
                           End Sub)
         Assert.Equal(cells(0), cells(1))
         Dim hatch = Cmd(defs, "Wall").InsertHatch
         Assert.Equal("ANSI31", hatch.PatternName)
-        Assert.Equal({2.0, 45.0, 0.5}, {hatch.Scale, hatch.Angle, hatch.Spacing})
+        Assert.Equal({2.5, 22.5, 0.5}, {hatch.Scale, hatch.Angle, hatch.Spacing})
     End Sub
 
     <Fact>
@@ -101,7 +108,7 @@ Public Class SetupDialogTests
                               combo(f, "cbLayer").SelectedItem = "Walls"
                               combo(f, "cbLinetype").SelectedItem = "Dashed"
                               combo(f, "cbLineweight").SelectedItem = AcadDrawingSource.LineWeightToString(Autodesk.AutoCAD.DatabaseServices.LineWeight.ByLayer)
-                              Text(f, "txScale", "2")
+                              Text(f, "txScale", "2.5")
                               Ui.Click(f, "cmdClearColor")
                               Ui.Click(f, "cmdOK")
                           End Sub,
@@ -127,7 +134,7 @@ Public Class SetupDialogTests
         Dim props = Cmd(defs, "Wall").SetupProps
         Assert.Equal({"Walls", Nothing}, {props.Layer, props.LineType})
         Assert.Equal(CInt(Autodesk.AutoCAD.DatabaseServices.LineWeight.ByLayer), props.LineWeight)
-        Assert.Equal(2.0, props.LinetypeScale)
+        Assert.Equal(2.5, props.LinetypeScale)
         ' The RGB colour picked is read back as the same colour.
         Assert.Equal("0,0,255", AcadDrawingSource.ColorFromString(props.Color).ToString)
     End Sub
@@ -135,6 +142,8 @@ Public Class SetupDialogTests
     <Fact>
     Public Sub VariablesAreAddedEditedAndDeleted()
         Dim defs = NewData()
+        ' An entry as imported, with spaces; selecting it leaves it as it is.
+        Cmd(defs, "Wall").SetVariables = "CLAYER = Walls"
         Dim add = Sub(f As Form, name As String, value As String)
                       Dim list = Ui.Find(Of ListBox)(f, "lbSetVariables")
                       list.SelectedIndex = list.Items.Count - 1
@@ -147,7 +156,6 @@ Public Class SetupDialogTests
                     End Function
         Dim cells = Setup(defs, Prop.SetVariables, "frmSetupVariables",
                           Sub(f)
-                              add(f, "CLAYER", "Walls")
                               add(f, "DIMSCALE", "20")
                               add(f, "FILLMODE", "0")
                               shown(f, 1)
@@ -163,6 +171,7 @@ Public Class SetupDialogTests
                               Ui.Click(f, "cmdCancel")
                           End Sub,
                           Sub(f) Ui.Click(f, "cmdOK"))
+        Assert.StartsWith("CLAYER = Walls", cells(0))
         Assert.Equal(cells(0), cells(1))
         Assert.Equal(cells(0), cells(2))
         Assert.Equal(cells(0), Cmd(defs, "Wall").SetVariables)

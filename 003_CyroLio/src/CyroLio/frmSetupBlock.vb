@@ -8,8 +8,8 @@ Public Class frmSetupBlock
         Me.BlockNameTextBox.Text = cmdIns.BlockName
         CyroLio.ElvatiaToolPalette.md_Commands_2.AcadToolPaletteAliasRemover(cmdIns.SourceFile)
         Me.SourceFileTextBox.Text = cmdIns.SourceFile
-        Me.ScaleTextBox.Text = cmdIns.Scale.ToString
-        Me.RotationTextBox.Text = cmdIns.Rotation.ToString
+        Me.ScaleTextBox.Text = cmdIns.Scale.ToString(Globalization.CultureInfo.InvariantCulture)
+        Me.RotationTextBox.Text = cmdIns.Rotation.ToString(Globalization.CultureInfo.InvariantCulture)
 
         ' Runs the validators once so the loaded values show in their normalized form before the
         ' user edits them.
@@ -98,7 +98,7 @@ Public Class frmSetupBlock
 
     Private Sub txScale_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScaleTextBox.Validated
         Try
-            Me.ScaleTextBox.Text = Val(Me.ScaleTextBox.Text)
+            Me.ScaleTextBox.Text = Val(Me.ScaleTextBox.Text).ToString(Globalization.CultureInfo.InvariantCulture)
         Catch ex As Exception
             Me.ScaleTextBox.Text = FENROTORObjectNames.Error_In_Text
         End Try
@@ -109,7 +109,7 @@ Public Class frmSetupBlock
 
     Private Sub txRotation_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotationTextBox.Validated
         Try
-            Me.RotationTextBox.Text = Val(Me.RotationTextBox.Text)
+            Me.RotationTextBox.Text = Val(Me.RotationTextBox.Text).ToString(Globalization.CultureInfo.InvariantCulture)
         Catch ex As Exception
             Me.RotationTextBox.Text = FENROTORObjectNames.Error_In_Text
         End Try

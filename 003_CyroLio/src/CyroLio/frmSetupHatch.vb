@@ -4,15 +4,15 @@ Public Class frmSetupHatch
     Public Function LoadData(ByRef cmdIns As ElvatiaToolPalette.cmdInsertHatch, ByVal parentForm As Form) As System.Windows.Forms.DialogResult
         PatternComboBox.Text = cmdIns.PatternName
         DwgPathTextBox.Text = cmdIns.SourceFile
-        ScaleTextBox.Text = cmdIns.Scale.ToString
+        ScaleTextBox.Text = cmdIns.Scale.ToString(Globalization.CultureInfo.InvariantCulture)
         If cmdIns.Angle < 0 Then
             ' A negative angle means unset. This marker is blanked by AngleTextBox_Validated, so
             ' the box shows empty rather than a negative number.
             AngleTextBox.Text = Chr(34)
         Else
-            AngleTextBox.Text = cmdIns.Angle.ToString
+            AngleTextBox.Text = cmdIns.Angle.ToString(Globalization.CultureInfo.InvariantCulture)
         End If
-        SpacingTextBox.Text = cmdIns.Spacing.ToString
+        SpacingTextBox.Text = cmdIns.Spacing.ToString(Globalization.CultureInfo.InvariantCulture)
         ' Runs the handlers directly so the loaded values are tidied before the dialog shows. They
         ' never read e, so Nothing is fine.
         ScaleTextBox_Validated(ScaleTextBox, Nothing)
@@ -60,7 +60,7 @@ Public Class frmSetupHatch
 
     Private Sub ScaleTextBox_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles ScaleTextBox.Validated
         Try
-            ScaleTextBox.Text = Val(ScaleTextBox.Text)
+            ScaleTextBox.Text = Val(ScaleTextBox.Text).ToString(Globalization.CultureInfo.InvariantCulture)
         Catch
             ScaleTextBox.Text = ""
         End Try
@@ -81,7 +81,7 @@ Public Class frmSetupHatch
             While db < 0
                 db += 360
             End While
-            AngleTextBox.Text = db.ToString
+            AngleTextBox.Text = db.ToString(Globalization.CultureInfo.InvariantCulture)
         Catch
             AngleTextBox.Text = ""
         End Try
@@ -91,7 +91,7 @@ Public Class frmSetupHatch
     Private Sub SpacingTextBox_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles SpacingTextBox.Validated
         Try
             ' The sign is dropped, e.g. -2.5 becomes 2.5.
-            SpacingTextBox.Text = Math.Abs(Val(SpacingTextBox.Text))
+            SpacingTextBox.Text = Math.Abs(Val(SpacingTextBox.Text)).ToString(Globalization.CultureInfo.InvariantCulture)
         Catch
             SpacingTextBox.Text = ""
         End Try

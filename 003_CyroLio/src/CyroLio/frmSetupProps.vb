@@ -28,7 +28,7 @@ Public Class frmSetupProps
     Public Function LoadData(ByRef cmdIns As ElvatiaToolPalette.cmdSetUpProps,
                              parentForm As Form) As DialogResult
         LoadLists()
-        ScaleBox.Text = cmdIns.LinetypeScale.ToString
+        ScaleBox.Text = cmdIns.LinetypeScale.ToString(Globalization.CultureInfo.InvariantCulture)
         LayerCombo.Text = cmdIns.Layer
         LinetypeCombo.Text = cmdIns.LineType
         TextStyleCombo.Text = cmdIns.TextStyle
@@ -106,7 +106,7 @@ Public Class frmSetupProps
         Try
             ' Val reads leading digits and gives 0 for text it cannot parse; Abs turns "-2.5" into
             ' 2.5.
-            ScaleBox.Text = Math.Abs(Val(ScaleBox.Text))
+            ScaleBox.Text = Math.Abs(Val(ScaleBox.Text)).ToString(Globalization.CultureInfo.InvariantCulture)
         Catch
             ScaleBox.Text = Constants.cItemNotSet
         End Try

@@ -65,8 +65,10 @@ Public Class frmSetupVariables
                 Catch ex As Exception
                     varname = selectedItem.Trim()
                 End Try
+                settingData = True
                 txName.Text = varname
                 txValue.Text = varvalue
+                settingData = False
             End If
         End If
     End Sub
