@@ -156,6 +156,12 @@ Public Class CommandSheetTests
             .SetupProps = New cmdSetUpProps With {.Layer = "Walls"}
         End With
         Using OnSheet(Sub(f, g)
+                          ' Ctrl+A (which takes the hidden palette cells too) and Lock/Unlock twice
+                          ' leave every cell as it was.
+                          For i = 1 To 2
+                              g.SelectAll()
+                              Ui.Click(f, "LockUnlockButton")
+                          Next
                           Dim w = Row(g, "Wall")
                           Assert.True(g.Rows(w).Cells(Col(g, Prop.MacroScript)).ReadOnly)
                           g.ClearSelection()

@@ -349,10 +349,10 @@ Friend Class PaletteEditorForm
             xCmdDefProp = 0
             Try
                 Dim tTag As String = CStr(xColumn.Tag)
-                xCmdDefProp = CInt(tTag)
+                xCmdDefProp = CInt(Split(tTag, STR3)(0))
                 Dim tPos As Integer = tTag.IndexOf(STR3)
                 If tPos >= 0 Then
-                    Dim tKey As String = CStr(CInt(tTag.Substring(tPos + 1)))
+                    Dim tKey As String = tTag.Substring(tPos + 1)
                     xCmdDef = PaletteDefs.Main.Commands(tKey)
                 End If
             Catch ex As Exception
@@ -1145,6 +1145,7 @@ Friend Class PaletteEditorForm
                 Dim commandDef As CommandDef = Nothing
                 Dim tCol As DataGridViewColumn = DataGrid.Columns(tCel.ColumnIndex)
                 Dim tRw As DataGridViewRow = DataGrid.Rows(tCel.RowIndex)
+                t1 = 0
                 GetColumnProps(tCol, t1, commandDef)
 
                 If t1 > 0 Then
@@ -1222,7 +1223,7 @@ Friend Class PaletteEditorForm
         Next col
     End Sub
 
-    Private Sub RunButton_Click(sender As Object, e As EventArgs) Handles RunButton.Click
+    Private Async Sub RunButton_Click(sender As Object, e As EventArgs) Handles RunButton.Click
         Dim tCurRow = DataGrid.CurrentRow
         If tCurRow Is Nothing Then
             MessageBoxX.Show("No row selected.", False, True, False)
@@ -1238,11 +1239,11 @@ Friend Class PaletteEditorForm
 
         Me.runCommandRef = cmdRef
 
-        ' RunCommand blocks until RunCommandClose clears runCommandRef. Wait keeps this handler
-        ' here until then, and the form is shown again afterwards.
+        ' RunCommand blocks until RunCommandClose clears runCommandRef on the UI thread, which Await
+        ' leaves free until then; the form is shown again afterwards.
         Dim t1 As New Threading.Tasks.Task(AddressOf RunCommand)
         t1.Start()
-        t1.Wait()
+        Await t1
         MyBase.Show()
     End Sub
 
@@ -1250,7 +1251,7 @@ Friend Class PaletteEditorForm
         ' The handler is added before the command starts, so a completion raised straight away
         ' still clears runCommandRef.
         AddHandler md_Commands_2.RunCommandDone, AddressOf RunCommandClose
-        Hide()
+        Invoke(New MethodInvoker(AddressOf Hide))
         ucPaletteControl.RunCommand(Nothing, runCommandRef)
         Do
         Loop Until runCommandRef Is Nothing
