@@ -249,6 +249,14 @@ Public Class PaletteSheetTests
         Assert.False(CType(Member(pe, "pnEditButtons"), Control).Enabled)
 
         Type(g, Row(g, "Beta"), 1, "Renamed")
+        ' A definition deleted together with its reference.
+        g.ClearSelection()
+        Row(g, "AlphaRef").Selected = True
+        Row(g, "Alpha").Selected = True
+        Ui.OnNextForm(Sub(m) Ui.Click(m, "No"))
+        Press(f, "DeleteButton")
+        Ui.Done()
+        Assert.Equal({"Renamed"}, Names(g))
         Press(f, "CancelButton")
         Pump()
         PaletteDefs.Main.Import_Palettes_All()

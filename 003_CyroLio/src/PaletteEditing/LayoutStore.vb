@@ -91,6 +91,7 @@ Friend Class LayoutStore
         Else
             result = editor.ShowDialog(owner)
         End If
+        editor.Dispose()
         If result <> DialogResult.OK Then
             defs.Parent.CommandCategories.CloneApply(savedCategories)
             Return result
@@ -155,6 +156,7 @@ Friend Class LayoutStore
         Else
             result = editor.ShowDialog(owner)
         End If
+        editor.Dispose()
         If result = DialogResult.OK Then
             Dim def As PaletteDef = palette.PaletteDefOrg
             palette.CustomCommandList.mRefs.Clear()
@@ -196,6 +198,7 @@ Friend Class LayoutStore
         Else
             result = editor.ShowDialog(owner)
         End If
+        editor.Dispose()
         If result = DialogResult.OK Then
             Dim picked As New List(Of CommandDef)
             For Each refList As CommandRefList In refLists

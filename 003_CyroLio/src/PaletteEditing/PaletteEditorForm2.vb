@@ -141,7 +141,7 @@ Friend Class PaletteEditorForm2
         Next
         ' Rows are removed after the loop so the list being walked is not changed under it.
         For Each row In RowsToRemove
-            Grid.Rows.Remove(row)
+            If Not row Is Nothing Then Grid.Rows.Remove(row)
         Next
         DescriptionLabel.Text = datagrid.FilterStatus(rowcount, filteredrowscount)
         ' The shown palette may have been deleted, so the side panel is cleared.
@@ -179,6 +179,7 @@ Friend Class PaletteEditorForm2
             End If
             MyBase.Show()
         Catch ex As System.Exception
+            MyBase.Show()
             MessageBoxX.Show(StringTable.GetString81() & ex.Message, False, False, False)
         End Try
     End Sub
@@ -795,7 +796,7 @@ Friend Class PaletteEditorForm2
     ''' <summary>
     ''' Rebuilds listdata in grid order from every row except row 0 and the new row. A row with no
     ''' ID value gets a new PaletteDef. A key that cannot be found is reported with its row index,
-    ''' and the row's values are still applied.
+    ''' and the row is left out.
     ''' </summary>
     Private Sub StoreRows()
         MessageBoxX.Lock(False)
@@ -821,6 +822,7 @@ Friend Class PaletteEditorForm2
                     index = row.Index
                     MessageBoxX.Show(message & index.ToString() & StringTable.GetString72() & ex.Message, False, False, False)
                 End Try
+                If palette Is Nothing Then Continue For
                 UpdatePaletteFromRow(palette, row)
                 palettes.Add(palette)
             End If
