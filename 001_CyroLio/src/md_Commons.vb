@@ -25,8 +25,8 @@ Public Class md_Commons
             st = st & delimiter & ar(n)
         Next
         ' Each element was prefixed with the delimiter, so the leading delimiter-length characters
-        ' are cut.
-        st = st.Substring(delimiter.Length)
+        ' are cut. With no element there is nothing to cut.
+        If endi >= starti Then st = st.Substring(delimiter.Length)
 
         Return st
 

@@ -56,6 +56,9 @@ Public Class CoreTests
         Main1.DataFolder.Integers("width") = 7
         Main1.Save()
         SettingsFile(file)
+        ' A save before any read keeps the settings in the file.
+        Main1.Save()
+        SettingsFile(file)
         Assert.Equal(dir, Main1.DataFolderPath)
         Assert.Equal("mine.json", Main1.DataFileName)
         Assert.Equal(7, Main1.DataFolder.Integers("width"))
@@ -97,6 +100,11 @@ Public Class CoreTests
         Assert.Equal({"draws", "^C^C_line", "Walls", "Draw", "Door"}, {line.Description, line.MacroScript, line.LayersOn, line.Category.Value, line.InsertBlock.BlockName})
         Assert.Same(d2(p2.Key), line.JumpToPalette)
         Assert.Same(q, CType(d2(r.Key), PaletteRef).PaletteDefOrg)
+        ' A command erased and brought back stays in its category's list.
+        line.Erased = True
+        line.Erased = False
+        d2.CommandCategories.Remove("Draw")
+        Assert.Empty(line.Category.Values)
         d2.Remove(d2(p2.Key))
         d2.RestorePreviousVersion()
         Assert.Equal(3, d2.Count)
@@ -151,6 +159,14 @@ Public Class CoreTests
         Dim details = d.ItemViaName("Details")
         Assert.Equal("Metric", CType(details(0), CommandDef).SetupProps.DimStyle)
         Assert.Same(wall, details(1))
+        ' A multileader style laid out over lines is read to its end.
+        Dim mleader = Path.Combine(dir, "mleader.atc"), parser As New PaletteDefs.Atc_Parser
+        File.WriteAllText(mleader, "<ToolPalette><Tools><Tool><ItemID idValue=""{M}""/><Properties><ItemName>Note</ItemName></Properties><Data><MLeader><MLeaderStyle>" &
+                          vbLf & "<BaseValue/><Value val=""Dot""/></MLeaderStyle></MLeader></Data></Tool></Tools></ToolPalette>")
+        Dim parse As New Threading.Thread(Sub() parser.Parse(mleader)) With {.IsBackground = True}
+        parse.Start()
+        Assert.True(parse.Join(20000))
+        Assert.Equal("Dot", parser._Pals.mCommands(0).SetupProps.MLeaderStyle)
     End Sub
 
     <Fact>
@@ -183,6 +199,13 @@ Public Class CoreTests
         Assert.Contains("2", results(0))
         Assert.Contains("1", results(1))
         Assert.Contains("3", results(2))
+        ' A group whose name element is empty leaves the groups after it in place.
+        Dim arg = Path.Combine(NewFolder(), "empty.arg"), parser As New PaletteDefs.Arg_Parser
+        File.WriteAllText(arg, "<?xml version=""1.0""?>" & vbLf & "<ToolPalettes><ToolPaletteGroups><ToolPaletteGroup><Name>All</Name><Description/><Children>" &
+                          "<ToolPaletteGroup><Name/><Description/><Children><Palette ID=""a""/></Children></ToolPaletteGroup>" &
+                          "<ToolPaletteGroup><Name>Details</Name><Description/><Children><Palette ID=""b""/></Children></ToolPaletteGroup></Children></ToolPaletteGroup></ToolPaletteGroups></ToolPalettes>")
+        parser.ParseArg(arg)
+        Assert.Equal({Nothing, "Details"}, parser.mToolPalG.mPalGroups.Select(Function(g) g.Name))
     End Sub
 
     <Fact>
@@ -236,6 +259,13 @@ Public Class CoreTests
         Assert.Equal({"A", "1"}, {cr.Name, cr.CountLocks.ToString})
         cr.Lock = 0
         Assert.Equal("A", cr.Name)
+        ' Locking and unlocking category and jump leaves them to the master again.
+        a.JumpToPalette = New PaletteDef("P", d)
+        cr.Lock = CommandRef.CmdDefPropName.Category Or CommandRef.CmdDefPropName.JumpToPalette
+        cr.Lock = 0
+        Assert.Same(a.Category, cr.Category)
+        Assert.Same(a.JumpToPalette, cr.JumpToPalette)
+        Assert.Same(a.JumpToPaletteGroup, cr.JumpToPaletteGroup)
         Dim t As New CommandDef("T", d.Commands)
         cr.TransferToDef(t)
         Assert.Equal({"A", "about A", "^C^C_pline"}, {t.Name, t.Description, t.MacroScript})
@@ -247,6 +277,28 @@ Public Class CoreTests
         Assert.Equal({a, b}, mine.mRefs.Select(Function(x) x.CommandDefOrg))
         Assert.Same(myB, mine.mRefs(1))
         Assert.Equal({"0", CommandRef.LockAll.ToString, "B"}, {mine.mRefs(0).Lock.ToString, myB.Lock.ToString, myB.Name})
+        ' No count, or none that matches, removes nothing.
+        Assert.Null(mine.RemoveCommandRef(a))
+        Assert.Same(myB, mine.RemoveCommandRef(b, 1))
+        Assert.Single(mine.mRefs)
+    End Sub
+
+    <Fact>
+    Public Sub CommandTools_TextFormReadsBack()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Dim block As New cmdInsertBlock
+            block.FromString(New cmdInsertBlock With {.BlockName = "Door", .Scale = 2.5, .Rotation = 12.5}.ToString)
+            Assert.Equal({2.5, 12.5}, {block.Scale, block.Rotation})
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CommandDef_DividesMacros()
+        Assert.Equal({""}, CommandDef.divideScriptToRun("^C").Single)
     End Sub
 
     <Fact>

@@ -31,12 +31,13 @@ Namespace ElvatiaToolPalette
                     Dim flevel As Integer = clevel
                     '1. Parse the Name
                     If ReadElement(reader, StringTable.DecodedString389(), clevel, StringTable.DecodedString389(), flevel) Then
+                        Dim emptyName As Boolean = reader.IsEmptyElement
                         Name = Atc_Parser.Parse_Name(reader)
 
-                        '====== Clear an empty element
-                        If reader.IsEmptyElement Then
-                            clevel -= 1
-                        End If
+                        '====== Parse_Name read past a non-empty name's end tag; the next read passes
+                        ' over the node it stopped on, so a start tag there is counted here
+                        If Not emptyName Then clevel -= 1
+                        If reader.NodeType = XmlNodeType.Element AndAlso Not reader.IsEmptyElement Then clevel += 1
                     End If
 
                     If ReadElement(reader, StringTable.DecodedString390(), clevel, cEmpty, flevel) Then

@@ -276,6 +276,7 @@ Namespace ElvatiaToolPalette
 
                 Catch ex As Exception
                     MessageBoxX.Show(StringTable.DecodedString306() & ex.Message, True, False, False)
+                    If img IsNot Nothing Then img.Dispose()
                     Return False
                 End Try
 
@@ -508,6 +509,8 @@ Namespace ElvatiaToolPalette
                         reader.Read()
                     ElseIf element = StringTable.DecodedString326() Then
                         reader.Skip()
+                    Else
+                        reader.Read()
                     End If
                 End While
             End Sub
@@ -554,6 +557,7 @@ Namespace ElvatiaToolPalette
 
                     If reader.NodeType = XmlNodeType.EndElement Then
                         If element = cachedElement Then Return
+                        reader.Read()
                     Else
                         reader.Read()
                     End If

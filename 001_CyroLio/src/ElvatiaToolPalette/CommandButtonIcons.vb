@@ -264,8 +264,11 @@ Namespace ElvatiaToolPalette
                 Dim realpath = GetRealPath(iconpath)
                 If File.Exists(realpath) Then
                     Try
-                        ' Replaces the placeholder so later GetIcon calls return the real image.
-                        ima = Image.FromFile(realpath)
+                        ' Replaces the placeholder so later GetIcon calls return the real image, a
+                        ' copy as in GetIcon, so the file is not kept open.
+                        Using bmp As New Bitmap(realpath)
+                            ima = New Bitmap(bmp)
+                        End Using
                         m_IconDic(iconpath) = ima
                     Catch ex As Exception
                         Return 1

@@ -58,13 +58,16 @@ Public Class CommandDef
         End Get
         Set(ByVal value As Boolean)
             ' Erasing removes the item and disposes its Category tag; restoring adds it back
-            ' without creating a new tag, and any exception from Add is discarded.
+            ' with a new tag holding the same categories, and any exception from Add is discarded.
             If value Then
                 Parent.Remove(Me)
                 Me.Category.Dispose()
             Else
                 Try
                     Parent.Add(Me)
+                    Dim tag As New Toolbox.CategoriesTag(Me.Category.Parent, Me.Category.Multi, Me.Category.Owner)
+                    tag.SetKeys(Me.Category.Keys)
+                    Me.Category = tag
                 Catch ex As Exception
                 End Try
             End If

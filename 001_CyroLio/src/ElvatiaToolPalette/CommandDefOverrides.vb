@@ -182,11 +182,10 @@ Namespace ElvatiaToolPalette
                 If LockToolTipText Then
                     ToolTipText = Nothing
                 End If
-                ' This runs the JumpToPaletteCode setter. If SetJumpToPaletteCode yields no
-                ' palette for Nothing, JumpToPaletteCodeSet becomes True, and the jump target
-                ' stops falling back to the master after unlocking.
+                ' The jump palette and group are dropped, and the flag cleared, so the jump target
+                ' falls back to the master again after unlocking.
                 If LockJumpToPalette Then
-                    JumpToPaletteCode = Nothing
+                    JumpToPalette = Nothing : JumpToPaletteGroup = Nothing : JumpToPaletteCodeSet = False
                 End If
                 If LockMacroScript Then
                     MacroScript = Nothing
@@ -214,11 +213,10 @@ Namespace ElvatiaToolPalette
                     SetVariables = Nothing
                 End If
 
-                ' Passing Nothing makes the Category setter store a new CategoriesTag instead of
-                ' Nothing. Once this field is unlocked again, its getter returns that tag rather
-                ' than the master's.
+                ' Cleared on the working definition itself, as the Category setter would store a new
+                ' CategoriesTag for Nothing, so the field inherits the master's again once unlocked.
                 If LockCategory Then
-                    Category = Nothing
+                    WorkingDef.Category = Nothing
                 End If
 
                 If LockInsertHatch Then
@@ -365,9 +363,9 @@ Namespace ElvatiaToolPalette
             End Get
         End Property
         ''' <summary>
-        ''' Set once a palette code resolves to no palette, and never reset. After that, a Nothing
-        ''' palette counts as a deliberate "no jump" override rather than "not set". The
-        ''' JumpToPalette setter does not touch this flag.
+        ''' Set once a palette code resolves to no palette, and reset only by locking the field.
+        ''' After that, a Nothing palette counts as a deliberate "no jump" override rather than
+        ''' "not set". The JumpToPalette setter does not touch this flag.
         ''' </summary>
         Dim JumpToPaletteCodeSet As Boolean
 
@@ -623,7 +621,9 @@ Namespace ElvatiaToolPalette
 
         ''' <summary>
         ''' count picks the 1-based occurrence of cmd, matched by reference identity. i tracks the
-        ''' index of the element being examined so it can be removed by position.
+        ''' index of the element being examined so it can be removed by position. As in
+        ''' GetCommandRef, the default of 0, or a count beyond the number of matches, removes
+        ''' nothing and returns Nothing.
         ''' </summary>
         Public Function RemoveCommandRef(cmd As CommandDef, Optional count As Integer = 0) As CommandRef
             Dim Result As CommandRef = Nothing
@@ -638,8 +638,10 @@ Namespace ElvatiaToolPalette
                 End If
                 i += 1
             Next
-            If n > 0 Then
+            If count > 0 AndAlso n = count Then
                 mRefs.RemoveAt(i)
+            Else
+                Result = Nothing
             End If
             Return Result
         End Function

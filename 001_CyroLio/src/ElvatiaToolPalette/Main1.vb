@@ -79,9 +79,10 @@ Public Class Main1
     Public Shared Sub Save()
         Try
             Dim ser = New JsonSerializer()
-
+            ' Read before the writer truncates the file, so settings not yet loaded are kept.
+            Dim data = DataFolder
             Using fl = New StreamWriter(MyDataPath)
-                ser.Serialize(fl, mydata)
+                ser.Serialize(fl, data)
             End Using
         Catch ex As Exception
 

@@ -795,10 +795,6 @@ Namespace ElvatiaToolPalette
                     Me._DataPath = datapath
                 End If
 
-                ' Opening the writer already creates or truncates the target file before any data
-                ' is built.
-                Dim stmWr As New System.IO.StreamWriter(Me._DataPath)
-
 
                 '================== Convert Version-1 Palettes to version-2 Palette Defs
 
@@ -814,7 +810,9 @@ Namespace ElvatiaToolPalette
                 '================== Save Version-2 Palette Defs
 
                 Dim sr As New Newtonsoft.Json.JsonSerializer
-                Using stmWr
+                ' The writer, which creates or truncates the target file, opens only once the
+                ' data is built.
+                Using stmWr As New System.IO.StreamWriter(Me._DataPath)
                     sr.Serialize(stmWr, x)
                 End Using
             Catch ex As System.Exception

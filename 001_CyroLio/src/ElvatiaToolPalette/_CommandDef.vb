@@ -187,12 +187,12 @@ Namespace ElvatiaToolPalette
                     Try
                         ' An icon under SettingPath or DefaultPath is stored as the two-character
                         ' marker plus the rest. The +1 drops the separator, so for a 10-character
-                        ' SettingPath the text after character 11 is kept. Shorter or Nothing
-                        ' paths throw into the empty Catch and stay as they are. The comparison is
+                        ' SettingPath the text after character 11 is kept. A Nothing path throws
+                        ' into the empty Catch and stays as it is. The comparison is
                         ' case-sensitive.
-                        If IconPath.Substring(0, Main1.DataFolder.SettingPath.Length) = Main1.DataFolder.SettingPath Then
+                        If IconPath.StartsWith(Main1.DataFolder.SettingPath, StringComparison.Ordinal) Then
                             IconPath = StringTable.DecodedString307() & IconPath.Substring(Main1.DataFolder.SettingPath.Length + 1)
-                        ElseIf IconPath.Substring(0, Main1.DataFolder.DefaultPath.Length) = Main1.DataFolder.DefaultPath Then
+                        ElseIf IconPath.StartsWith(Main1.DataFolder.DefaultPath, StringComparison.Ordinal) Then
                             IconPath = StringTable.DecodedString307() & IconPath.Substring(Main1.DataFolder.DefaultPath.Length + 1)
                         End If
                     Catch ex As Exception

@@ -59,7 +59,8 @@ Namespace ElvatiaToolPalette
                         If Me.IsUnspecifiedValue(pName, d) Then
 
                         Else
-                            result = result & StringTable.DecodedString166 & pName & StringTable.DecodedString177 & d.ToString(StringTable.DecodedString178)
+                            ' Written with a point, as Val in FromString reads it in any culture.
+                            result = result & StringTable.DecodedString166 & pName & StringTable.DecodedString177 & d.ToString(StringTable.DecodedString178, Globalization.CultureInfo.InvariantCulture)
                         End If
                     Else
                         ' Booleans and whole numbers reach the check as Doubles here. A type that
