@@ -59,6 +59,7 @@ Namespace ElvatiaToolPalette
                         If Me.IsUnspecifiedValue(pName, d) Then
 
                         Else
+                            ' Written with a point, as Val in FromString reads it in any culture.
                             result = result & StringTable.DecodedString166 & pName & StringTable.DecodedString177 & d.ToString(StringTable.DecodedString178, Globalization.CultureInfo.InvariantCulture)
                         End If
                     Else
