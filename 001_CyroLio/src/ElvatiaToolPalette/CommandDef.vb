@@ -329,50 +329,50 @@ Public Class CommandDef
         Return cmd
     End Function
 
-    Private m_AuxDataOne As LayerEntry
-    Private m_AuxDataTwo As LimitSettings
-    Private m_AuxDataThree As TextStyle
-    Private m_AuxDataFour As ReportSettings
-    Private m_AuxDataFive As DimensionStyle
+    Private m_LayerProps As LayerEntry
+    Private m_StyleProps As LimitSettings
+    Private m_BlockProps As TextStyle
+    Private m_HatchProps As ReportSettings
+    Private m_MLeaderProps As DimensionStyle
 
-    Friend Function GetAuxDataOne() As LayerEntry
-        Return m_AuxDataOne
+    Friend Function GetLayerProps() As LayerEntry
+        Return m_LayerProps
     End Function
 
-    Friend Sub SetAuxDataOne(ByVal value As LayerEntry)
-        m_AuxDataOne = value
+    Friend Sub SetLayerProps(ByVal value As LayerEntry)
+        m_LayerProps = value
     End Sub
 
-    Friend Function GetAuxDataTwo() As LimitSettings
-        Return m_AuxDataTwo
+    Friend Function GetStyleProps() As LimitSettings
+        Return m_StyleProps
     End Function
 
-    Friend Sub SetAuxDataTwo(ByVal value As LimitSettings)
-        m_AuxDataTwo = value
+    Friend Sub SetStyleProps(ByVal value As LimitSettings)
+        m_StyleProps = value
     End Sub
 
-    Friend Function GetAuxDataThree() As TextStyle
-        Return m_AuxDataThree
+    Friend Function GetBlockProps() As TextStyle
+        Return m_BlockProps
     End Function
 
-    Friend Sub SetAuxDataThree(ByVal value As TextStyle)
-        m_AuxDataThree = value
+    Friend Sub SetBlockProps(ByVal value As TextStyle)
+        m_BlockProps = value
     End Sub
 
-    Friend Function GetAuxDataFour() As ReportSettings
-        Return m_AuxDataFour
+    Friend Function GetHatchProps() As ReportSettings
+        Return m_HatchProps
     End Function
 
-    Friend Sub SetAuxDataFour(ByVal value As ReportSettings)
-        m_AuxDataFour = value
+    Friend Sub SetHatchProps(ByVal value As ReportSettings)
+        m_HatchProps = value
     End Sub
 
-    Friend Function GetAuxDataFive() As DimensionStyle
-        Return m_AuxDataFive
+    Friend Function GetMLeaderProps() As DimensionStyle
+        Return m_MLeaderProps
     End Function
 
-    Friend Sub SetAuxDataFive(ByVal value As DimensionStyle)
-        m_AuxDataFive = value
+    Friend Sub SetMLeaderProps(ByVal value As DimensionStyle)
+        m_MLeaderProps = value
     End Sub
 
     Public Property unknowntabledata As String

@@ -18,45 +18,45 @@ Namespace ElvatiaToolPalette
             ''' serialiser. Only what ApplyProps copied into SetupProps, InsertBlock and InsertHatch
             ''' survives a save and reload.
             ''' </summary>
-            Private mGeometry As LimitSettings
-            Private mLayerData As LayerEntry
-            Private mInsertBlock As TextStyle
-            Private mInsertHatch As ReportSettings
-            Private mMLeaderStyle As DimensionStyle
+            Private mStyleProps As LimitSettings
+            Private mLayerProps As LayerEntry
+            Private mBlockProps As TextStyle
+            Private mHatchProps As ReportSettings
+            Private mMLeaderProps As DimensionStyle
 
             Friend Function GetStyleProps() As LimitSettings
-                Return mGeometry
+                Return mStyleProps
             End Function
             Friend Sub SetStyleProps(ByVal value As LimitSettings)
-                mGeometry = value
+                mStyleProps = value
             End Sub
 
             Friend Function GetLayerProps() As LayerEntry
-                Return mLayerData
+                Return mLayerProps
             End Function
             Friend Sub SetLayerProps(ByVal value As LayerEntry)
-                mLayerData = value
+                mLayerProps = value
             End Sub
 
             Friend Function GetBlockProps() As TextStyle
-                Return mInsertBlock
+                Return mBlockProps
             End Function
             Friend Sub SetBlockProps(ByVal value As TextStyle)
-                mInsertBlock = value
+                mBlockProps = value
             End Sub
 
             Friend Function GetHatchProps() As ReportSettings
-                Return mInsertHatch
+                Return mHatchProps
             End Function
             Friend Sub SetHatchProps(ByVal value As ReportSettings)
-                mInsertHatch = value
+                mHatchProps = value
             End Sub
 
             Friend Function GetMLeaderProps() As DimensionStyle
-                Return mMLeaderStyle
+                Return mMLeaderProps
             End Function
             Friend Sub SetMLeaderProps(ByVal value As DimensionStyle)
-                mMLeaderStyle = value
+                mMLeaderProps = value
             End Sub
 #End Region
 
@@ -174,11 +174,11 @@ Namespace ElvatiaToolPalette
                     Name = .Name
                     Description = .Description
                     ToolTipText = .ToolTipText
-                    SetStyleProps(.GetAuxDataTwo())
-                    SetLayerProps(.GetAuxDataOne())
-                    SetBlockProps(.GetAuxDataThree())
-                    SetHatchProps(.GetAuxDataFour())
-                    SetMLeaderProps(.GetAuxDataFive())
+                    SetStyleProps(.GetStyleProps())
+                    SetLayerProps(.GetLayerProps())
+                    SetBlockProps(.GetBlockProps())
+                    SetHatchProps(.GetHatchProps())
+                    SetMLeaderProps(.GetMLeaderProps())
                     unknowntooldata = .unknowntooldata
                     unknowntabledata = .unknowntabledata
                     unknownlightdata = .unknownlightdata
@@ -227,11 +227,11 @@ Namespace ElvatiaToolPalette
             Public Sub TransferTo(ByVal cmdDef As CommandDef, Optional ByVal notyetjump As Boolean = False)
                 With cmdDef
                     .MacroScript = MacroScript
-                    .SetAuxDataTwo(GetStyleProps())
-                    .SetAuxDataOne(GetLayerProps())
-                    .SetAuxDataThree(GetBlockProps())
-                    .SetAuxDataFour(GetHatchProps())
-                    .SetAuxDataFive(GetMLeaderProps())
+                    .SetStyleProps(GetStyleProps())
+                    .SetLayerProps(GetLayerProps())
+                    .SetBlockProps(GetBlockProps())
+                    .SetHatchProps(GetHatchProps())
+                    .SetMLeaderProps(GetMLeaderProps())
                     .unknowntabledata = unknowntabledata
                     .unknownlightdata = unknownlightdata
                     .unknowntooldata = unknowntooldata
