@@ -380,13 +380,13 @@ Namespace ElvatiaToolPalette
                             Case StringTable.DecodedString72()
                                 _cmd.SetBlockProps(New TextStyle)
 
-                                GetLayerData(reader, _cmd.GetBlockProps())
+                                ParseBlockData(reader, _cmd.GetBlockProps())
                                 bDataComplete = True
 
                             Case StringTable.DecodedString51()
                                 _cmd.SetHatchProps(New ReportSettings)
 
-                                GetMLeadData(reader, _cmd.GetHatchProps())
+                                ParseHatchData(reader, _cmd.GetHatchProps())
                                 bDataComplete = True
 
                             Case StringTable.DecodedString53()
@@ -601,7 +601,7 @@ Namespace ElvatiaToolPalette
 
             ''' <summary>
             ''' Reads until its own end tag. The holder fields are reused as carriers: Timeout gets
-            ''' the value from _GetStartPoint_Z_Data and MinimumLevel the one from _GetW.
+            ''' the value from _GetColor and MinimumLevel the one from _GetW.
             ''' </summary>
             Private Sub ParseGeometry(ByVal reader As XmlTextReader, ByVal co As LimitSettings, Optional ByVal lo As LayerEntry = Nothing)
                 Dim lColor As Long
@@ -615,10 +615,10 @@ Namespace ElvatiaToolPalette
                         Dim element As String = reader.Name.ToLower
                         Select Case element
                             Case StringTable.DecodedString56()
-                                _GetStartPoint_XY_Data(reader, lo)
+                                _GetLayer(reader, lo)
 
                             Case StringTable.DecodedString80()
-                                _GetStartPoint_Z_Data(reader, lColor)
+                                _GetColor(reader, lColor)
                                 ' -1 when the value element is absent.
                                 co.Timeout = lColor
 
@@ -655,7 +655,7 @@ Namespace ElvatiaToolPalette
                 End While
             End Sub
 
-            Private Sub GetLayerData(ByVal reader As XmlTextReader, ByVal co As TextStyle)
+            Private Sub ParseBlockData(ByVal reader As XmlTextReader, ByVal co As TextStyle)
                 Dim cachedElement As String = reader.Name.ToLower
                 reader.Read()
                 While Not reader.EOF
@@ -719,7 +719,7 @@ Namespace ElvatiaToolPalette
             ''' <summary>
             ''' No Case Else: an unknown element's value is read by Parse_Name and dropped.
             ''' </summary>
-            Private Sub GetMLeadData(ByVal reader As XmlTextReader, ByVal astatic As ReportSettings)
+            Private Sub ParseHatchData(ByVal reader As XmlTextReader, ByVal hatchData As ReportSettings)
                 Dim cachedElement As String = reader.Name.ToLower
                 reader.Read()
                 While Not reader.EOF
@@ -743,33 +743,33 @@ Namespace ElvatiaToolPalette
 
                             Select Case element
                                 Case StringTable.DecodedString354()
-                                    astatic.Title = ElementValueText
+                                    hatchData.Title = ElementValueText
                                 Case StringTable.DecodedString355()
-                                    astatic.Subtitle = ElementValueText
+                                    hatchData.Subtitle = ElementValueText
                                 Case StringTable.DecodedString356()
-                                    astatic.Footer = ElementValueText
+                                    hatchData.Footer = ElementValueText
                                 Case StringTable.DecodedString343()
-                                    astatic.Header = ElementValueText
+                                    hatchData.Header = ElementValueText
                                 Case StringTable.DecodedString357()
-                                    astatic.Width = ElementValue
+                                    hatchData.Width = ElementValue
                                 Case StringTable.DecodedString41()
-                                    astatic.Height = ElementValue
+                                    hatchData.Height = ElementValue
                                 Case StringTable.DecodedString346()
-                                    astatic.Author = ElementValueText
+                                    hatchData.Author = ElementValueText
                                 Case StringTable.DecodedString358()
-                                    astatic.Margin = ElementValue
+                                    hatchData.Margin = ElementValue
                                 Case StringTable.DecodedString359()
-                                    astatic.Padding = ElementValue
+                                    hatchData.Padding = ElementValue
                                 Case StringTable.DecodedString360()
-                                    astatic.Spacing = ElementValue
+                                    hatchData.Spacing = ElementValue
                                 Case StringTable.DecodedString361()
-                                    astatic.Scale = ElementValue
+                                    hatchData.Scale = ElementValue
                                 Case StringTable.DecodedString362()
-                                    astatic.Offset = ElementValue
+                                    hatchData.Offset = ElementValue
                                 Case StringTable.DecodedString363()
-                                    astatic.Visible = (ElementValueText = StringTable.DecodedString292())
+                                    hatchData.Visible = (ElementValueText = StringTable.DecodedString292())
                                 Case StringTable.DecodedString364()
-                                    astatic.Notes = ElementValueText
+                                    hatchData.Notes = ElementValueText
                             End Select
 
                         Catch
@@ -781,7 +781,7 @@ Namespace ElvatiaToolPalette
 
 #Region "reader commands"
 
-            Private Sub _GetStartPoint_XY_Data(ByVal reader As XmlTextReader, ByVal lo As LayerEntry)
+            Private Sub _GetLayer(ByVal reader As XmlTextReader, ByVal lo As LayerEntry)
                 ' When lo is Nothing, a local LayerEntry receives the values and they are not
                 ' returned to the caller.
                 If lo Is Nothing Then lo = New LayerEntry
@@ -820,7 +820,7 @@ Namespace ElvatiaToolPalette
             ''' <summary>
             ''' Gives -1 when no value element appears. Val then CLng turns "12.7" into 13.
             ''' </summary>
-            Private Sub _GetStartPoint_Z_Data(ByVal reader As XmlTextReader, ByRef lo As Long)
+            Private Sub _GetColor(ByVal reader As XmlTextReader, ByRef lo As Long)
                 lo = -1
                 Dim cachedelement As String = reader.Name.ToLower
                 While reader.Read

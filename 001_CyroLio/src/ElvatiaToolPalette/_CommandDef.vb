@@ -79,7 +79,7 @@ Namespace ElvatiaToolPalette
                     If GetStyleProps() IsNot Nothing Then
                         With SetupProps
                             ' Timeout carries the value that ParseGeometry read through
-                            ' _GetStartPoint_Z_Data, or -1 when none.
+                            ' _GetColor, or -1 when none.
                             .Rgb = GetStyleProps().Timeout
                             .LineType = GetStyleProps().Code
                             .TextStyle = GetStyleProps().Label
