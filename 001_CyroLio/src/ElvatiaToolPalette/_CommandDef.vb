@@ -353,7 +353,7 @@ Namespace ElvatiaToolPalette
             Private mLabLog As Toolbox.LogTexts
             Private Const cPalTabName As String = "Test Palette: automatically created"
 
-            Private t As PaletteDef
+            Private mTestLabPal As PaletteDef
 #End Region
 
 #Region "Constructors"
@@ -441,7 +441,7 @@ Namespace ElvatiaToolPalette
 #Region "TestLabPal; BuildTestLab; addNavLinks"
             Public ReadOnly Property TestLabPal As PaletteDef
                 Get
-                    Return t
+                    Return mTestLabPal
                 End Get
             End Property
 
@@ -462,19 +462,19 @@ Namespace ElvatiaToolPalette
                     For Each CandP As PaletteDef In pals
 
                         If CandP.Name = StringTable.DecodedString376() Then
-                            t = CandP
+                            mTestLabPal = CandP
                             Exit For
                         End If
                     Next
                     ' An existing test palette, found by name, is cleared and refilled. Running
                     ' this again never adds a second one.
-                    If Not t Is Nothing Then 'Only create a new palette if none has been found.
-                        t.Clear()
+                    If Not mTestLabPal Is Nothing Then 'Only create a new palette if none has been found.
+                        mTestLabPal.Clear()
                     Else
-                        t = New PaletteDef(StringTable.DecodedString376(), pals)
+                        mTestLabPal = New PaletteDef(StringTable.DecodedString376(), pals)
                     End If
 
-                    t.Description = StringTable.DecodedString377()
+                    mTestLabPal.Description = StringTable.DecodedString377()
 
                     ' The first three sections show at most five commands each. A count of 0 means
                     ' no limit.
@@ -485,7 +485,7 @@ Namespace ElvatiaToolPalette
                     AddCaption(Me.mIconList, StringTable.DecodedString382(), 0)
 
                     '========= Assemble a complete list of all of the items lacking a palette
-                    Dim PalCommands As List(Of CommandDef) = t.AllCommands(False)
+                    Dim PalCommands As List(Of CommandDef) = mTestLabPal.AllCommands(False)
 
                     AddNavLinks(PalCommands, pals)
 
@@ -501,20 +501,20 @@ Namespace ElvatiaToolPalette
                 Dim itotal As Integer
                 If _cmdlist.Count > 0 Then
 
-                    t.AddLabel(CoreproCaption, -1)
+                    mTestLabPal.AddLabel(CoreproCaption, -1)
 
                     For Each cmddef As CommandDef In _cmdlist
 
                         If icount > 0 AndAlso itotal = icount Then
                             Exit For
                         Else
-                            t.AddCommand(cmddef, -1)
+                            mTestLabPal.AddCommand(cmddef, -1)
                             itotal += 1
                         End If
 
                     Next
 
-                    t.AddLine(-1)
+                    mTestLabPal.AddLine(-1)
                 End If
             End Sub
 
