@@ -885,17 +885,17 @@ Namespace ElvatiaToolPalette
 
         Public Sub FixLogsShow()
             ' The log store exists only after a fix or a test palette build has run.
-            If Me.mLogText_FixLogsBooleans_Storage Is Nothing Then
+            If Me.mFixLogs Is Nothing Then
                 MessageBoxX.Show(StringTable.DecodedString229(), False, True, False)
             Else
-                Me.mLogText_FixLogsBooleans_Storage.Show(cEmpty, False)
+                Me.mFixLogs.Show(cEmpty, False)
             End If
 
 
         End Sub
 
 #Region "Apply Fixes: Macro and Icon Data"
-        Private mLogText_FixLogsBooleans_Storage As Toolbox.LogTexts
+        Private mFixLogs As Toolbox.LogTexts
         Public Sub FixTPNavigateMacro()
             MessageBoxX.Lock(False)
             Dim sMacro, sCmdName As String
@@ -921,11 +921,11 @@ Namespace ElvatiaToolPalette
 
             ' Both entries are emptied on every run, so results from an earlier run do not linger
             ' when nothing is found.
-            With Me.mLogText_FixLogsBooleans_Storage(2)
+            With Me.mFixLogs(2)
                 .Content = cEmpty
                 .Status = cEmpty
             End With
-            With Me.mLogText_FixLogsBooleans_Storage(1)
+            With Me.mFixLogs(1)
                 .Content = cEmpty
                 .Status = cEmpty
             End With
@@ -935,7 +935,7 @@ Namespace ElvatiaToolPalette
 
                 If sNavigationCommands.Count > 0 Then
 
-                    With Me.mLogText_FixLogsBooleans_Storage(2)
+                    With Me.mFixLogs(2)
                         .Content = cEmpty
 
                         For Each scommand As String In sNavigationCommands
@@ -946,7 +946,7 @@ Namespace ElvatiaToolPalette
                 End If
 
                 If sBadMacronames.Count > 0 Then
-                    With Me.mLogText_FixLogsBooleans_Storage(1)
+                    With Me.mFixLogs(1)
                         .Content = cEmpty
 
                         For Each scommand As String In sBadMacronames
@@ -959,20 +959,20 @@ Namespace ElvatiaToolPalette
         End Sub
 
         Private Sub SetupLogFixes()
-            If Me.mLogText_FixLogsBooleans_Storage Is Nothing Then
+            If Me.mFixLogs Is Nothing Then
 
 
-                Me.mLogText_FixLogsBooleans_Storage = New Toolbox.LogTexts(StringTable.DecodedString230(), StringTable.DecodedString231())
+                Me.mFixLogs = New Toolbox.LogTexts(StringTable.DecodedString230(), StringTable.DecodedString231())
 
-                Me.mLogText_FixLogsBooleans_Storage.Title = StringTable.DecodedString232()
+                Me.mFixLogs.Title = StringTable.DecodedString232()
                 ' The add order fixes the indexes used elsewhere: 0 for FixIcon, 1 and 2 for
                 ' FixTPNavigateMacro, 3 for CreateTestLab. Keep this order.
-                Me.mLogText_FixLogsBooleans_Storage.Add(StringTable.DecodedString233(), cEmpty, False)
+                Me.mFixLogs.Add(StringTable.DecodedString233(), cEmpty, False)
 
-                Me.mLogText_FixLogsBooleans_Storage.Add(StringTable.DecodedString234(), cEmpty, False)
+                Me.mFixLogs.Add(StringTable.DecodedString234(), cEmpty, False)
 
-                Me.mLogText_FixLogsBooleans_Storage.Add(StringTable.DecodedString235(), cEmpty, False)
-                Me.mLogText_FixLogsBooleans_Storage.Add(StringTable.DecodedString236(), cEmpty, False)
+                Me.mFixLogs.Add(StringTable.DecodedString235(), cEmpty, False)
+                Me.mFixLogs.Add(StringTable.DecodedString236(), cEmpty, False)
             End If
         End Sub
 
@@ -998,7 +998,7 @@ Namespace ElvatiaToolPalette
 
             SetupLogFixes()
 
-            With Me.mLogText_FixLogsBooleans_Storage(0)
+            With Me.mFixLogs(0)
                 .Content = cEmpty
                 .Status = cEmpty
 
@@ -1025,7 +1025,7 @@ Namespace ElvatiaToolPalette
             Dim _CommandDefsNav As New SumOfCommandDefs(Me)
 
             SetupLogFixes()
-            Dim labelog As Toolbox.LogText = Me.mLogText_FixLogsBooleans_Storage(3)
+            Dim labelog As Toolbox.LogText = Me.mFixLogs(3)
             ' Returns Nothing when there are no commands, because then no test palette is built.
             If _CommandDefsNav.CollectSuspectCmds(labelog) Then
                 Return _CommandDefsNav.TestLabPal
