@@ -49,7 +49,7 @@ Namespace ElvatiaToolPalette
             m_IconDic.Add(Main1.msEmpty, Nothing)
             ' IconIsUnKnown and ReinitUnknownIcons compare against this exact instance by
             ' reference.
-            m_UnknownIcon = Placeholders.H()
+            m_UnknownIcon = Placeholders.UnknownIcon()
         End Sub
 
         ''' <summary>

@@ -8,7 +8,7 @@ Namespace ElvatiaToolPalette
         ''' <summary>
         ''' Stands for an icon whose file cannot be loaded.
         ''' </summary>
-        Public Shared Function H() As Image
+        Public Shared Function UnknownIcon() As Image
             Return New Bitmap(32, 32)
         End Function
 
