@@ -21,7 +21,7 @@ Public Class Main1
     Public Shared msPropScale As String = NameOf(cmdInsertHatch.Scale)
     Public Shared msPropSpacing As String = NameOf(cmdInsertHatch.Spacing)
     Public Shared msPropPenwidth As String = NameOf(cmdInsertHatch.PenWidth)
-    Public Shared msPropDbl As String = NameOf(cmdInsertHatch.Offset)
+    Public Shared msPropOffset As String = NameOf(cmdInsertHatch.Offset)
     Public Shared msPropLineweight As String = NameOf(cmdSetUpProps.LineWeight)
     Public Shared msPropLinetypeScale As String = NameOf(cmdSetUpProps.LinetypeScale)
 

@@ -37,13 +37,13 @@ Namespace ElvatiaToolPalette
 
         ''' <summary>
         ''' Scale and spacing are never unset, so zero is a real value for them. Pen width and
-        ''' msPropDbl are unset at zero. Any other name is reported as unset.
+        ''' msPropOffset are unset at zero. Any other name is reported as unset.
         ''' </summary>
         Public Overloads Overrides Function IsUnspecifiedValue(ByVal propname As String, ByVal value As Double) As Boolean
             Select Case propname
                 Case Is = Main1.msPropAngle
                     Return value < 0
-                Case Is = Main1.msPropPenwidth, Main1.msPropDbl
+                Case Is = Main1.msPropPenwidth, Main1.msPropOffset
                     Return value = 0
                 Case Main1.msPropScale, Main1.msPropSpacing
                     Return False
