@@ -221,8 +221,7 @@ Namespace ElvatiaToolPalette
         Public Shared Function GetIcon(ByVal index As Integer, ByVal size As Integer, ByVal dic As Dictionary(Of Integer, Image)) As Image
             If dic.ContainsKey(index) Then Return dic.Item(index)
             ' Width is size + k and height is size. For example, size 24 gives 34 by 24.
-            Dim k = 10, img As Image = Nothing
-            img = GetIcon(index)
+            Dim k = 10, img As Image = GetIcon(index)
             If img IsNot Nothing Then
                 img = Commons1.FillImage(img, size + k, size, 0, 0, size, size)
             End If

@@ -962,8 +962,7 @@ PaletteGroupdef:
             Return
         End If
 
-        Dim testedpar As String = newsubcmd
-        cmdlist.Add(testedpar)
+        cmdlist.Add(newsubcmd)
     End Sub
 
     Friend Shared Function GroupScriptCommands(ByVal macro As String) As List(Of List(Of String))

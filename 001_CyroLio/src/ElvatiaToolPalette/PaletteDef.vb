@@ -190,8 +190,6 @@ Public Class PaletteDef
             Throw New Exception(StringTable.DecodedString260())
         End If
         If mcommands.ContainsKey(index) Then
-            Dim ind As Integer = Me.GetCommandIndex(index)
-            Dim mcmddef As CommandDef = mcommands(index)
             mcommands.Remove(index)
         End If
         If mlabels.ContainsKey(index) Then
@@ -252,9 +250,7 @@ Public Class PaletteDef
     End Function
     Public Overridable ReadOnly Property Count As Integer
         Get
-            Dim cnt As Integer = 0
-            cnt = mcommands.Count + Me.mlabels.Count
-            Return cnt
+            Return mcommands.Count + Me.mlabels.Count
         End Get
     End Property
 

@@ -243,11 +243,9 @@ Namespace ElvatiaToolPalette
                     Dim stmRd As New System.IO.StreamReader(Me._DataPath)
                     Using stmRd
                         '===================== restore the PalDefs from file
-                        Dim tmppals As New _Palettes
-
                         ' A file holding JSON null gives Nothing, which Import_Palettes_Partial
                         ' ignores.
-                        tmppals = x.Deserialize(stmRd, GetType(_Palettes))
+                        Dim tmppals As _Palettes = x.Deserialize(stmRd, GetType(_Palettes))
 
                         ' Only the home palette is fully built here. Other palettes stay as shells
                         ' until requested by key.

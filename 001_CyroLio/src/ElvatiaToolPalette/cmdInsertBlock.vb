@@ -24,7 +24,7 @@ Namespace ElvatiaToolPalette
 
             Dim props = Me.GetType.GetProperties()
             For Each p As PropertyInfo In props
-                pNames.Add((p.Name))
+                pNames.Add(p.Name)
                 pValues.Add(p.GetValue(Me, Nothing))
             Next
         End Sub
@@ -44,8 +44,7 @@ Namespace ElvatiaToolPalette
             Me.GetPropertyValues(pnames, pvalues)
             Dim i As Integer
             For Each pName As String In pnames
-                Dim pvalue As Object = Nothing
-                pvalue = pvalues.Item(i)
+                Dim pvalue As Object = pvalues.Item(i)
                 ' Nothing values are skipped. For strings, VB treats Nothing as equal to an empty
                 ' string, so empty strings are left out as well.
                 If pvalue IsNot Nothing Then
