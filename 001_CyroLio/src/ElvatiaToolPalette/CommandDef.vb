@@ -422,7 +422,7 @@ Public Class CommandDef
     Private Shared Function GetCommandFromMacro(ByVal macro As String, ByVal StartCmdName As String, ParamArray excludedcmds As String()) As String
         Dim stcmdname As String
         Dim ars() As String
-        Dim rararef As String
+        Dim separator As String
         Dim stcmd As Integer
         Dim encmd As Integer
         Dim i As Integer
@@ -435,14 +435,14 @@ Public Class CommandDef
                            macro.Contains(StringTable.DecodedString33() + StartCmdName) OrElse
                            macro.Contains(StringTable.DecodedString34() + StartCmdName) Then
 
-            ' Splitting uses ';' when DecodedString35 appears and a space otherwise; rararef is
+            ' Splitting uses ';' when DecodedString35 appears and a space otherwise; separator is
             ' the matching string used to rejoin.
             If macro.Contains(StringTable.DecodedString35()) Then
                 ars = macro.Split(";"c)
-                rararef = StringTable.DecodedString35()
+                separator = StringTable.DecodedString35()
             Else
                 ars = macro.Split(" "c)
-                rararef = StringTable.DecodedString36()
+                separator = StringTable.DecodedString36()
             End If
             stcmd = -1
             encmd = -1
@@ -469,7 +469,7 @@ Public Class CommandDef
                 ' ars.Length, so i - 1 is the last token. For tokens a, start, x, end, y the slice
                 ' is 1 to 2; without end it would be 1 to 4.
                 If encmd < 0 Then encmd = i - 1
-                stcmdname = CStr(md_Commons.JoinArStr(ars, rararef, stcmd, encmd))
+                stcmdname = CStr(md_Commons.JoinArStr(ars, separator, stcmd, encmd))
             End If
         Else
             stcmdname = Nothing
@@ -504,7 +504,7 @@ Public Class CommandDef
     ''' caller excluded it.
     ''' </summary>
     Private Shared Function isEndingCMD(ByVal com As String, ByVal excludedcmds As String()) As Boolean
-        If Not GetIsenStartMacroCS().Contains(com) AndAlso
+        If Not GetStartCommands().Contains(com) AndAlso
                 Not com Like StringTable.DecodedString38() Then Return False
         If excludedcmds.Contains(com) Then Return False
         Return True
@@ -664,7 +664,7 @@ PaletteGroupdef:
     ''' A new array is built on each call. Callers compare entries with lower-cased command names,
     ''' so only lower-case entries can match.
     ''' </summary>
-    Private Shared Function GetIsenStartMacroCS() As String()
+    Private Shared Function GetStartCommands() As String()
         Return New String() _
                        {StringTable.DecodedString39(),
                         StringTable.DecodedString51(),
@@ -858,7 +858,7 @@ PaletteGroupdef:
     End Function
 
     Private Shared Function GetCmdMacro(ByVal macro As String) As List(Of String)
-        Dim arfirstcomments As List(Of String) = New List(Of String)()
+        Dim tokens As List(Of String) = New List(Of String)()
 
         Dim currentcmd As String = StringTable.DecodedString26()
 
@@ -869,65 +869,65 @@ PaletteGroupdef:
                 ' after their first character are passed back through GetCmdMacro and their tokens
                 ' added one by one.
                 If currentcmd Like StringTable.DecodedString167() Then
-                    SetCmdList(arfirstcomments, currentcmd)
+                    SetCmdList(tokens, currentcmd)
                 ElseIf currentcmd.IndexOf(StringTable.DecodedString168()) > 0 Then
                     For Each subcmd As String In GetCmdMacro(currentcmd)
-                        SetCmdList(arfirstcomments, subcmd)
+                        SetCmdList(tokens, subcmd)
                     Next
                 Else
-                    SetCmdList(arfirstcomments, currentcmd)
+                    SetCmdList(tokens, currentcmd)
                 End If
             Next
-            Return arfirstcomments
+            Return tokens
         End If
 
-        Dim shoufindcheck As String = Nothing
-        Dim currentcmdwidth As Integer = 0
+        Dim opener As String = Nothing
+        Dim depth As Integer = 0
         For Each sinchar As Char In macro
             Dim currentchar As String = CStr(sinchar)
             ' The state checks come before the separator checks, so DecodedString36 and
             ' DecodedString35 inside a quoted or bracketed section stay part of the token. Nesting
             ' example: opener, opener, closer, closer moves the depth 0, 1, 0, and the second
             ' closer ends the section.
-            If shoufindcheck = StringTable.DecodedString168() Then
+            If opener = StringTable.DecodedString168() Then
                 ' The closing character stays in the token and nothing is flushed; following
                 ' characters are appended until the next separator.
-                If currentchar = shoufindcheck Then shoufindcheck = Nothing : currentcmdwidth = 0
+                If currentchar = opener Then opener = Nothing : depth = 0
                 currentcmd = currentcmd & currentchar
-            ElseIf shoufindcheck = StringTable.DecodedString27() Then
+            ElseIf opener = StringTable.DecodedString27() Then
                 If currentchar = StringTable.DecodedString27() Then
-                    currentcmdwidth = currentcmdwidth + 1
+                    depth = depth + 1
                 ElseIf currentchar = StringTable.DecodedString28() Then
-                    If currentcmdwidth = 0 Then
-                        shoufindcheck = Nothing
-                        currentcmdwidth = 0
+                    If depth = 0 Then
+                        opener = Nothing
+                        depth = 0
                     Else
-                        currentcmdwidth = currentcmdwidth - 1
+                        depth = depth - 1
                     End If
                 End If
                 currentcmd = currentcmd & currentchar
             ElseIf currentchar = StringTable.DecodedString36() Then
-                SetCmdList(arfirstcomments, currentcmd)
+                SetCmdList(tokens, currentcmd)
                 currentcmd = StringTable.DecodedString26()
             ElseIf currentchar = StringTable.DecodedString35() Then
-                SetCmdList(arfirstcomments, currentcmd)
+                SetCmdList(tokens, currentcmd)
                 currentcmd = StringTable.DecodedString26()
             ElseIf currentchar = StringTable.DecodedString168() Then
-                If currentcmd <> StringTable.DecodedString26() Then SetCmdList(arfirstcomments, currentcmd)
+                If currentcmd <> StringTable.DecodedString26() Then SetCmdList(tokens, currentcmd)
                 currentcmd = currentchar
-                shoufindcheck = currentchar
+                opener = currentchar
             ElseIf currentchar = StringTable.DecodedString27() Then
-                If currentcmd <> StringTable.DecodedString26() Then SetCmdList(arfirstcomments, currentcmd)
+                If currentcmd <> StringTable.DecodedString26() Then SetCmdList(tokens, currentcmd)
                 currentcmd = currentchar
-                shoufindcheck = currentchar
+                opener = currentchar
             Else
                 currentcmd = currentcmd & currentchar
             End If
         Next
 
-        If currentcmd <> StringTable.DecodedString26() Then SetCmdList(arfirstcomments, currentcmd)
+        If currentcmd <> StringTable.DecodedString26() Then SetCmdList(tokens, currentcmd)
 
-        Return arfirstcomments
+        Return tokens
     End Function
 
     Private Shared Sub SetCmdList(cmdlist As List(Of String), ByVal newsubcmd As String)
@@ -966,19 +966,19 @@ PaletteGroupdef:
     End Sub
 
     Friend Shared Function GroupScriptCommands(ByVal macro As String) As List(Of List(Of String))
-        Dim arfirstcomments As List(Of String) = GetCmdMacro(macro)
-        Dim arsecondecomands As List(Of List(Of String)) = New List(Of List(Of String))()
-        Dim iscmds As String() = GetIsenStartMacroCS()
+        Dim tokens As List(Of String) = GetCmdMacro(macro)
+        Dim groups As List(Of List(Of String)) = New List(Of List(Of String))()
+        Dim iscmds As String() = GetStartCommands()
         Dim currentlist As List(Of String) = Nothing
-        For Each subcommand In arfirstcomments
+        For Each subcommand In tokens
             ' The prefix closes the current group and inserts a one-entry group holding
             ' DecodedString176; any remaining text of the token is then grouped as a token of its
             ' own.
             If subcommand.Length >= 4 AndAlso subcommand.Substring(0, 4).ToUpper() = StringTable.DecodedString46() Then
-                If currentlist IsNot Nothing Then arsecondecomands.Add(currentlist)
+                If currentlist IsNot Nothing Then groups.Add(currentlist)
                 currentlist = New List(Of String)
                 currentlist.Add(StringTable.DecodedString176())
-                arsecondecomands.Add(currentlist)
+                groups.Add(currentlist)
                 currentlist = Nothing
                 subcommand = subcommand.Substring(4)
                 If subcommand = StringTable.DecodedString26() Then subcommand = Nothing
@@ -997,14 +997,14 @@ PaletteGroupdef:
                 ' A token matching DecodedString167 forms a group of its own and closes the one
                 ' before it; the next token starts a fresh group.
                 If subcom Like StringTable.DecodedString167() Then
-                    If currentlist IsNot Nothing Then arsecondecomands.Add(currentlist)
+                    If currentlist IsNot Nothing Then groups.Add(currentlist)
                     currentlist = New List(Of String)
                     currentlist.Add(subcommand)
-                    arsecondecomands.Add(currentlist)
+                    groups.Add(currentlist)
                     currentlist = Nothing
                 ElseIf currentlist Is Nothing OrElse iscmds.Contains(subcom) _
                    OrElse subcom Like StringTable.DecodedString38() Then
-                    If currentlist IsNot Nothing Then arsecondecomands.Add(currentlist)
+                    If currentlist IsNot Nothing Then groups.Add(currentlist)
                     currentlist = New List(Of String)
                     currentlist.Add(subcommand)
                 Else
@@ -1012,9 +1012,9 @@ PaletteGroupdef:
                 End If
             End If
         Next
-        If currentlist IsNot Nothing Then arsecondecomands.Add(currentlist)
+        If currentlist IsNot Nothing Then groups.Add(currentlist)
 
-        Return arsecondecomands
+        Return groups
     End Function
 
 End Class
