@@ -1013,20 +1013,20 @@ Namespace ElvatiaToolPalette
 
 
         Public Sub CreateSummary(ByVal imcmds As Dictionary(Of String, CommandDef), ByVal log As Toolbox.LogText)
-            Dim _CommandDefsNav As New SumOfCommandDefs(imcmds)
+            Dim sums As New SumOfCommandDefs(imcmds)
 
-            _CommandDefsNav.CreateSummary(log)
+            sums.CreateSummary(log)
 
         End Sub
 
         Public Function CreateTestLab() As PaletteDef
-            Dim _CommandDefsNav As New SumOfCommandDefs(Me)
+            Dim sums As New SumOfCommandDefs(Me)
 
             SetupLogFixes()
             Dim labelog As Toolbox.LogText = Me.mFixLogs(3)
             ' Returns Nothing when there are no commands, because then no test palette is built.
-            If _CommandDefsNav.CollectSuspectCmds(labelog) Then
-                Return _CommandDefsNav.TestLabPal
+            If sums.CollectSuspectCmds(labelog) Then
+                Return sums.TestLabPal
             End If
             Return Nothing
         End Function
