@@ -772,7 +772,7 @@ Namespace ElvatiaToolPalette
         ''' Icons are reloaded only when the data folder changes, compared case-insensitively. The
         ''' Main1 paths are updated afterwards, so the comparison sees the old folder.
         ''' </summary>
-        Private Sub IconDataPathPlan()
+        Private Sub UpdateDataFolderSettings()
             If Main1.DataFolderPath.ToUpper <> System.IO.Path.GetDirectoryName(Me._DataPath).ToUpper Then
                 CommandButtonIcons.Reload()
             End If
@@ -818,7 +818,7 @@ Namespace ElvatiaToolPalette
             End Try
 
             ' Runs even after a failed save.
-            IconDataPathPlan()
+            UpdateDataFolderSettings()
 
             RaiseEvent Reloaded()
         End Sub
@@ -864,7 +864,7 @@ Namespace ElvatiaToolPalette
             Me._DataPath = datapath
             ' DataPath is set first so the icon folder check compares against the new file's
             ' folder.
-            IconDataPathPlan()
+            UpdateDataFolderSettings()
 
             Load(datapath)
         End Sub
