@@ -152,8 +152,8 @@ Public Class CommandDef
                                            ByRef jumptopalette As PaletteDef,
                                            ByRef jumptopalettegroup As Toolbox.CategoriesTag)
         Dim sp As Integer
-        Dim palettetcode As String = Nothing
-        Dim palettetgrouptcode As String = Nothing
+        Dim paletteCode As String = Nothing
+        Dim groupCode As String = Nothing
 
         ' A null code leaves both targets as they were.
         If code Is Nothing Then Return
@@ -162,22 +162,22 @@ Public Class CommandDef
         ' palette name.
         sp = code.IndexOf(StringTable.DecodedString27())
         If sp < 0 Then
-            palettetcode = code
+            paletteCode = code
         Else
-            palettetcode = code.Substring(0, sp).Trim()
-            palettetgrouptcode = code.Substring(sp + 1)
-            palettetgrouptcode = palettetgrouptcode.Substring(0, palettetgrouptcode.Length - 1)
+            paletteCode = code.Substring(0, sp).Trim()
+            groupCode = code.Substring(sp + 1)
+            groupCode = groupCode.Substring(0, groupCode.Length - 1)
         End If
         ' A part equal to DecodedString26 leaves the matching ByRef value unchanged.
-        If palettetcode <> StringTable.DecodedString26() Then
-            jumptopalette = PaletteDefs.Main.ItemViaName(palettetcode)
+        If paletteCode <> StringTable.DecodedString26() Then
+            jumptopalette = PaletteDefs.Main.ItemViaName(paletteCode)
         End If
-        If palettetgrouptcode <> StringTable.DecodedString26() Then
+        If groupCode <> StringTable.DecodedString26() Then
             jumptopalettegroup = New Toolbox.CategoriesTag(PaletteDefs.Main.PaletteGroups, True, Nothing)
 
             ' Only a positive index is accepted; any other result leaves the group Nothing rather
             ' than an empty tag.
-            Dim index As Integer = jumptopalettegroup.Parent.Has(palettetgrouptcode)
+            Dim index As Integer = jumptopalettegroup.Parent.Has(groupCode)
             If index > 0 Then
                 jumptopalettegroup.Add(index)
             Else
@@ -583,7 +583,7 @@ Public Class CommandDef
                                              Optional ByRef missingTPGName As String = Nothing
                                              ) As Boolean
         Dim TpName As String
-        Dim isGroupBookMaked As Boolean
+        Dim isGroupBookmarked As Boolean
 
         missingTPName = Nothing
         missingTPGName = Nothing
@@ -600,13 +600,13 @@ Public Class CommandDef
             Dim macroremain As String = macroupper
 
             Dim oldcomname As String
-            oldcomname = GetComNameFromTPGNav(Me.MacroScript, TpName, isGroupBookMaked)
+            oldcomname = GetComNameFromTPGNav(Me.MacroScript, TpName, isGroupBookmarked)
 
             ' No navigation command means nothing to convert.
             If oldcomname Is Nothing Then Return True
             Dim tpgnav As PaletteDef = Nothing
             Dim tpgrnav As Toolbox.CategoriesTag = Nothing
-            If isGroupBookMaked Then
+            If isGroupBookmarked Then
                 ErrCurrentStep = 3
                 Dim palcat As Toolbox.Categories = PaletteDefs.Main.PaletteGroups
                 For Each idx As Integer In palcat.Keys
@@ -632,7 +632,7 @@ Public Class CommandDef
             ' Only the plain palette form records missingTPName. Returning False here leaves
             ' MacroScript unchanged.
             If tpgnav Is Nothing Then
-                If Not isGroupBookMaked Then missingTPName = TpName
+                If Not isGroupBookmarked Then missingTPName = TpName
                 Toolbox.MessageBoxX.Show(StringTable.DecodedString48() & TpName, True, False, False)
                 Return False
             End If

@@ -49,7 +49,7 @@ Public Class PaletteRef : Inherits PaletteDef
     ''' Clone path: it copies the given list instead of the definition's, and it leaves Description
     ''' and Group keys as they are.
     ''' </summary>
-    Friend Sub New(clonned As Boolean, CloneKey As String,
+    Friend Sub New(cloned As Boolean, CloneKey As String,
                    orgdef As PaletteDef, orglist As CommandRefList)
         MyBase.New(True, CloneKey, orgdef.Parent)
         mparentpaldef = orgdef
