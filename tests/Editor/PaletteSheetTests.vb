@@ -234,7 +234,7 @@ Public Class PaletteSheetTests
         Assert.Equal("3", CStr(Row(g, "Alpha").Cells(5).FormattedValue))
 
         ' The label (third item) moves up, down again, and is removed.
-        Dim item = Function(i As Integer) CType(CType(PanelOfButtoAutoWrap.GetButtonsFromTop(CType(Member(pe, "pnButtons"), Panel)), List(Of Control))(i), Button)
+        Dim item = Function(i As Integer) CType(CType(PanelOfButtonAutoWrap.GetButtonsFromTop(CType(Member(pe, "pnButtons"), Panel)), List(Of Control))(i), Button)
         item(2).PerformClick()
         Press(pe, "cmdUp")
         Assert.Equal("lab", alpha(1))

@@ -638,12 +638,12 @@ Public Class ucPaletteControl
 
     Public Event CommandDefClick(cmdDef As ElvatiaToolPalette.CommandDef, cmdRef As ElvatiaToolPalette.CommandRef)
 
-    Public WithEvents PanelButtonWr As PanelOfButtoAutoWrap
+    Public WithEvents PanelButtonWr As PanelOfButtonAutoWrap
     ''' <summary>
     ''' Reference to the panel who contain the headers of the palette
     ''' </summary>
     ''' <remarks></remarks>
-    Public PanelWHeader As PanelOfButtoAutoWrap
+    Public PanelWHeader As PanelOfButtonAutoWrap
 
     Private Const TopHeader As Integer = 10
     Private Const TopButtons As Integer = 10
@@ -742,10 +742,10 @@ Public Class ucPaletteControl
             pnHeaders.Height = 40
         End If
 
-        PanelWHeader = New PanelOfButtoAutoWrap(pnHeaders, False)
+        PanelWHeader = New PanelOfButtonAutoWrap(pnHeaders, False)
 
         ' setback is read only here, so changing it needs a rebuild; SetBackChange does that.
-        PanelButtonWr = New PanelOfButtoAutoWrap(pnButtons, setback > 0)
+        PanelButtonWr = New PanelOfButtonAutoWrap(pnButtons, setback > 0)
 
         Dim mCmd As Button
 

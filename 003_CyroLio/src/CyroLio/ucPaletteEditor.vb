@@ -77,7 +77,7 @@ Public Class ucPaletteEditor
 
     ''' <summary>
     ''' Moves the selected items as one block to one place above the first of them, the same move
-    ''' that PanelOfButtoAutoWrap.MoveUp makes with their buttons, so the selection stays.
+    ''' that PanelOfButtonAutoWrap.MoveUp makes with their buttons, so the selection stays.
     ''' </summary>
     Private Sub cmdUp_Click(sender As Object, e As EventArgs) Handles cmdUp.Click
         Dim selection As List(Of Integer) = PanelButtonWr.Selection_Indices()
@@ -92,7 +92,7 @@ Public Class ucPaletteEditor
 
     ''' <summary>
     ''' Moves the selected items as one block to one place below the last of them, the same move
-    ''' that PanelOfButtoAutoWrap.MoveDown makes with their buttons.
+    ''' that PanelOfButtonAutoWrap.MoveDown makes with their buttons.
     ''' </summary>
     Private Sub cmdDown_Click(sender As Object, e As EventArgs) Handles cmdDown.Click
         Dim selection As List(Of Integer) = PanelButtonWr.Selection_Indices()

@@ -6,7 +6,7 @@ Imports FENROTOR_World_Menu_Builder1
 
 
 Namespace CyroLio
-Public Class PanelOfButtoAutoWrap
+Public Class PanelOfButtonAutoWrap
     'Contains and wraps buttons that are placed at same x with a arranged vertical
     'with label, can resize both
     'controls can be inserted or removed
