@@ -71,13 +71,13 @@ Public Class AddInTests
             Run("FENROTORToolPalettes_FixLostFocus", "Yes")
             Assert.Equal(2.0F, ucPaletteControl.setback)
             Assert.True(CBool(Friendly("My.MySettings", "SetFocusManually")))
-            Assert.True(view.m.PanelButtonWr.winx32_SetFocusManually)
+            Assert.True(view.m.PanelButtonWr.SetFocusManually)
             Run("FENROTORToolPalettes_FixLostFocus")
             Assert.Equal(2.0F, ucPaletteControl.setback)
             Run("FENROTORToolPalettes_FixLostFocus", "No")
             Assert.Equal(0.0F, ucPaletteControl.setback)
             Assert.False(CBool(Friendly("My.MySettings", "SetFocusManually")))
-            Assert.False(view.m.PanelButtonWr.winx32_SetFocusManually)
+            Assert.False(view.m.PanelButtonWr.SetFocusManually)
         Finally
             field.SetValue(Nothing, Nothing)
         End Try

@@ -292,7 +292,7 @@ Public Class PaletteTests
         ucPaletteControl.setback = 5
         view.m.SetBackChange()
         Assert.Equal(New Rectangle(5, 5, border.Width - 10, border.Height - 10), inner.Bounds)
-        Assert.True(view.m.PanelButtonWr.winx32_SetFocusManually)
+        Assert.True(view.m.PanelButtonWr.SetFocusManually)
         Dim button = Items(view).Single
         Dim colour = button.BackColor
         move(button, 3)
@@ -302,7 +302,7 @@ Public Class PaletteTests
         ucPaletteControl.setback = 0
         view.m.SetBackChange()
         Assert.Equal(New Rectangle(0, 0, border.Width, border.Height), inner.Bounds)
-        Assert.False(view.m.PanelButtonWr.winx32_SetFocusManually)
+        Assert.False(view.m.PanelButtonWr.SetFocusManually)
     End Sub
 
     <Fact>

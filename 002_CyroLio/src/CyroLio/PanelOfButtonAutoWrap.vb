@@ -26,7 +26,7 @@ Public Class PanelOfButtonAutoWrap
     ''' <param name="setfocus_manually">OBSOLETE, CHECK THIS OUT WHETHER CAN BE DELETED, TRUE: button.mouse_move event change backcolor, false: keep backcolor </param>
     Public Sub New(newpanel As Panel, Optional setfocus_manually As Boolean = False)
 
-        winx32_SetFocusManually = setfocus_manually
+        SetFocusManually = setfocus_manually
 
         _panel = newpanel
         Populate_ButtonAutoWrap_List()
@@ -66,7 +66,7 @@ Public Class PanelOfButtonAutoWrap
 
         End If
 
-        If winx32_SetFocusManually Then AddHandler button.MouseMove, AddressOf control_MouseMove
+        If SetFocusManually Then AddHandler button.MouseMove, AddressOf control_MouseMove
 
     End Sub
 
@@ -80,7 +80,7 @@ Public Class PanelOfButtonAutoWrap
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Property winx32_SetFocusManually As Boolean
+    Public Property SetFocusManually As Boolean
 
 
     ''' <summary>
@@ -100,7 +100,7 @@ Public Class PanelOfButtonAutoWrap
 
         'Sort list
 
-        buttonlist.Sort(AddressOf Highest_Thentall) 'Return -1, 0, 1
+        buttonlist.Sort(AddressOf CompareTop) 'Return -1, 0, 1
         Return buttonlist
 
     End Function
@@ -108,7 +108,7 @@ Public Class PanelOfButtonAutoWrap
     ''' <summary>
     ''' List.Sort is not stable, so controls with equal Top may come back in any order.
     ''' </summary>
-    Private Shared Function Highest_Thentall(ByVal b1 As Control, ByVal b2 As Control) As Integer
+    Private Shared Function CompareTop(ByVal b1 As Control, ByVal b2 As Control) As Integer
         Dim result As Integer
         If b1.Top > b2.Top Then
             result = 1 'Higher comes first
@@ -222,7 +222,7 @@ Public Class PanelOfButtonAutoWrap
 
         ' The MouseMove handler is removed only if the flag has the same value it had when the
         ' control was added.
-        If winx32_SetFocusManually Then RemoveHandler buttonOrLabel.MouseMove, AddressOf control_MouseMove
+        If SetFocusManually Then RemoveHandler buttonOrLabel.MouseMove, AddressOf control_MouseMove
 
         'Remove from wrapped list, buttonOrLabel points sometimes to Label, sometimes to Button
         Dim wrap As ButtonAutoWrap = Nothing
