@@ -54,7 +54,7 @@ Public Class PaletteTests
         PaletteDefs.Main.Reload()
         Window = New PaletteSet("P", "P", Guid.NewGuid)
         Dim view As New PaletteView
-        view.SetupLaoyout(Window)
+        view.SetupLayout(Window)
         Window.MinimumSize = view.MinimumSize + New Size(20, 0)
         Window.Add("P", view)
         Window.Dock = DockSides.Left

@@ -25,7 +25,7 @@ Namespace CyroLio
         ''' Shows the home palette, in the view mode chosen in the editor, now and again each time
         ''' the palettes are reloaded.
         ''' </summary>
-        Public Sub SetupLaoyout(pal As PaletteSet)
+        Public Sub SetupLayout(pal As PaletteSet)
             AddHandler ElvatiaToolPalette.PaletteDefs.Main.Reloaded, AddressOf ShowHomePalette
             ShowHomePalette()
         End Sub

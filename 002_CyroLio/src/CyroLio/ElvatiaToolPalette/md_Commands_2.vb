@@ -25,17 +25,17 @@ Namespace CyroLio.ElvatiaToolPalette
         ''' gives 24.3 and passes a maximum of 25.1. A missing or non-numeric value returns False.
         ''' </summary>
         Public Shared Function ValidCadVersion(maxversion As Double) As Boolean
-            Dim vaild As Boolean = False
+            Dim valid As Boolean = False
             Dim ver = Autodesk.AutoCAD.ApplicationServices.Core.Application.GetSystemVariable("ACADVER")
             If ver IsNot Nothing Then
                 Dim val As Double
                 If Double.TryParse(ver.ToString.Substring(0, 4), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, val) Then
                     If val <= maxversion Then
-                        vaild = True
+                        valid = True
                     End If
                 End If
             End If
-            Return vaild
+            Return valid
         End Function
 
 
@@ -175,7 +175,7 @@ Namespace CyroLio.ElvatiaToolPalette
                         MainPalette.Icon = New System.Drawing.Icon(IO.Path.Combine(Global.My.Application.Info.DirectoryPath, "Resources\tools.ico"))
 
                         PaletteControl = New PaletteView ' our custom user control
-                        PaletteControl.SetupLaoyout(MainPalette)
+                        PaletteControl.SetupLayout(MainPalette)
                         Dim s = PaletteControl.MinimumSize
                         ' The palette set is kept 20 pixels wider than the control's minimum.
                         s.Width += 20
