@@ -65,7 +65,7 @@ Public Class AddInTests
         Dim defs As New PaletteDefs(IO.Path.Combine(NewFolder(), "f.json"))
         Dim view As New PaletteView
         view.m.ShowPalette(New PaletteDef("F", defs))
-        Dim field = GetType(md_Commands_2).GetField("PaletteControl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim field = GetType(PaletteCommands).GetField("PaletteControl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
         field.SetValue(Nothing, view)
         Try
             Run("FENROTORToolPalettes_FixLostFocus", "Yes")
@@ -134,17 +134,17 @@ Public Class AddInTests
 
     <Fact>
     Public Sub PaletteStaysClosedWithoutLicence()
-        Assert.True(md_Commands_2.ValidCadVersion(25.1))
-        Assert.False(md_Commands_2.ValidCadVersion(24.0))
+        Assert.True(PaletteCommands.ValidCadVersion(25.1))
+        Assert.False(PaletteCommands.ValidCadVersion(24.0))
         ' Also where a comma is the decimal separator and a period groups thousands.
         Dim culture = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         Try
-            Assert.True(md_Commands_2.ValidCadVersion(25.1))
+            Assert.True(PaletteCommands.ValidCadVersion(25.1))
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = culture
         End Try
         Run("FENROTORToolPalettes")
-        Assert.Null(Friendly("CyroLio.ElvatiaToolPalette.md_Commands_2", "MainPalette"))
+        Assert.Null(Friendly("CyroLio.ElvatiaToolPalette.PaletteCommands", "MainPalette"))
     End Sub
 End Class

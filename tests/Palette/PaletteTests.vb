@@ -257,8 +257,8 @@ Public Class PaletteTests
         Defs.HomePalette = home
         Dim view = OpenPalette()
         Dim done = 0
-        Dim handler As md_Commands_2.RunCommandDoneEventHandler = Sub() done += 1
-        AddHandler md_Commands_2.RunCommandDone, handler
+        Dim handler As PaletteCommands.RunCommandDoneEventHandler = Sub() done += 1
+        AddHandler PaletteCommands.RunCommandDone, handler
         Try
             Click(view, "Wall")
             Assert.Equal({"Walls", "3", "Schedule"}, {"CLAYER", "CELTSCALE", "CTABLESTYLE"}.Select(AddressOf Var))
@@ -268,7 +268,7 @@ Public Class PaletteTests
             Assert.Null(Box)
             Assert.Equal(1, done)
         Finally
-            RemoveHandler md_Commands_2.RunCommandDone, handler
+            RemoveHandler PaletteCommands.RunCommandDone, handler
         End Try
         Assert.Equal({"0", "1", "Standard"}, {"CLAYER", "CELTSCALE", "CTABLESTYLE"}.Select(AddressOf Var))
         Assert.True(Db.Cecolor.IsByLayer)

@@ -94,7 +94,7 @@ Public Class ucPaletteControl
                 If cmdRef.InsertHatch IsNot Nothing AndAlso cmdRef.InsertHatch.PatternName <> StringTable.GetString27() Then
                     changeLayers = True
                     With cmdRef.InsertHatch
-                        ElvatiaToolPalette.md_Commands_2.AcadToolPaletteAliasRemover(.SourceFile)
+                        ElvatiaToolPalette.PaletteCommands.AcadToolPaletteAliasRemover(.SourceFile)
                     End With
                 End If
 
@@ -104,7 +104,7 @@ Public Class ucPaletteControl
 
                             Changedrawing = True
                             With cmdRef.InsertBlock
-                                ElvatiaToolPalette.md_Commands_2.AcadToolPaletteAliasRemover(.SourceFile)
+                                ElvatiaToolPalette.PaletteCommands.AcadToolPaletteAliasRemover(.SourceFile)
                             End With
                         End If
                     End With

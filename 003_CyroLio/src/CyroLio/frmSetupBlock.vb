@@ -6,7 +6,7 @@ Public Class frmSetupBlock
     Public Function LoadData(ByRef cmdIns As CyroLio.ElvatiaToolPalette.cmdInsertBlock, ByVal parentForm As Windows.Forms.Form) As Windows.Forms.DialogResult
 
         Me.BlockNameTextBox.Text = cmdIns.BlockName
-        CyroLio.ElvatiaToolPalette.md_Commands_2.AcadToolPaletteAliasRemover(cmdIns.SourceFile)
+        CyroLio.ElvatiaToolPalette.PaletteCommands.AcadToolPaletteAliasRemover(cmdIns.SourceFile)
         Me.SourceFileTextBox.Text = cmdIns.SourceFile
         Me.ScaleTextBox.Text = cmdIns.Scale.ToString(Globalization.CultureInfo.InvariantCulture)
         Me.RotationTextBox.Text = cmdIns.Rotation.ToString(Globalization.CultureInfo.InvariantCulture)

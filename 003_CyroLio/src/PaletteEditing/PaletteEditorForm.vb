@@ -935,7 +935,7 @@ Friend Class PaletteEditorForm
             Select Case toolPaletteProp
                 Case CommandRef.CmdDefPropName.JumpToPalette
                     CommandDef.SetJumpToPaletteCode(t4, chosenCmdPaletteRef, chosenCmdCategoryTag)
-                    If md_Commands_2.SelectJumpToPalette(PaletteDefs.Main,
+                    If PaletteCommands.SelectJumpToPalette(PaletteDefs.Main,
                                                          chosenCmdPaletteRef, chosenCmdCategoryTag,
                                                          Me, Nothing, True) Then
                         chosenPaletteCode = CommandDef.GetJumpToPaletteCode(chosenCmdPaletteRef, chosenCmdCategoryTag)
@@ -1250,7 +1250,7 @@ Friend Class PaletteEditorForm
     Private Sub RunCommand()
         ' The handler is added before the command starts, so a completion raised straight away
         ' still clears runCommandRef.
-        AddHandler md_Commands_2.RunCommandDone, AddressOf RunCommandClose
+        AddHandler PaletteCommands.RunCommandDone, AddressOf RunCommandClose
         Invoke(New MethodInvoker(AddressOf Hide))
         ucPaletteControl.RunCommand(Nothing, runCommandRef)
         Do
@@ -1259,7 +1259,7 @@ Friend Class PaletteEditorForm
     End Sub
 
     Private Sub RunCommandClose()
-        RemoveHandler md_Commands_2.RunCommandDone, AddressOf RunCommandClose
+        RemoveHandler PaletteCommands.RunCommandDone, AddressOf RunCommandClose
         runCommandRef = Nothing
     End Sub
 

@@ -921,7 +921,7 @@ Friend Class PaletteEditorForm2
     Private Sub EditPaletteGroupsMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles EditPaletteGroupsItem.Click
         Dim pd As PaletteDefs = pt
         Dim palref As PaletteDef = Nothing, categtag As CategoriesTag = Nothing
-        If md_Commands_2.SelectJumpToPalette(pd, palref, categtag, Me, StringTable.GetString157(), False) Then
+        If PaletteCommands.SelectJumpToPalette(pd, palref, categtag, Me, StringTable.GetString157(), False) Then
             Me.RefreshRows(Nothing)
         End If
     End Sub

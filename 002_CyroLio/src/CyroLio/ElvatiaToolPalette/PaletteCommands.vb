@@ -11,7 +11,7 @@ Namespace CyroLio.ElvatiaToolPalette
     ''' <summary>
     ''' Commands for the tool palette and helpers for palette selection and path aliases.
     ''' </summary>
-    Public Class md_Commands_2
+    Public Class PaletteCommands
         Friend Shared MainPalette As PaletteSet
         Friend Shared PaletteControl As PaletteView
         ''' <summary>
