@@ -75,9 +75,9 @@ Public Class ucPaletteControl
 
                 Toolbox.MessageBoxX.Lock(False)
 
-                checkVars(cmdRef, drjtbw, tr)
+                SetLayerStates(cmdRef, drjtbw, tr)
 
-                insertDWGFl(cmdRef, drjtbw, tr)
+                ApplySetVariables(cmdRef, drjtbw, tr)
 
                 Try
                     ' Opens the file through its shell association. A failure is shown, and the
@@ -116,7 +116,7 @@ Public Class ucPaletteControl
                 If Changedrawing OrElse changeLayers OrElse cmdRef.MacroScript <> StringTable.GetString27() Then
 
 
-                    SendGeneralPropstoNull(cmdRef, drjtbw, resName)
+                    ApplySetupProps(cmdRef, drjtbw, resName)
 
                 End If
 
@@ -124,7 +124,7 @@ Public Class ucPaletteControl
                 ' after the commit.
                 If changeLayers AndAlso cmdRef.MacroScript = StringTable.GetString27() Then cmdRef.MacroScript = StringTable.GetString145()
 
-                setupPropsSetValueCheck(cmdRef)
+                SetHatchVariables(cmdRef)
 
                 If Changedrawing Then
                     With cmdRef.InsertBlock
@@ -163,7 +163,7 @@ Public Class ucPaletteControl
         AcEdCall.acedPostCommand("FENROTORToolPalettes" & vbCr)
 
 
-        ' resName collects the failures from SendGeneralPropstoNull. It is empty when everything
+        ' resName collects the failures from ApplySetupProps. It is empty when everything
         ' applied.
         If resName <> StringTable.GetString27() Then Commons1.ThisEditor.WriteMessage(resName & StringTable.GetString26())
 
@@ -174,7 +174,7 @@ Public Class ucPaletteControl
     ''' its leading LF, which Trim removes; for example, "A=1\r\nB=2" gives "A=1" and "\nB=2". An
     ''' empty line is skipped, and a line without the separator is reported like an unknown name.
     ''' </summary>
-    Private Shared Sub insertDWGFl(cmdRef As ElvatiaToolPalette.CommandRef, drjtbw As AcadDrawing, tr As Transaction)
+    Private Shared Sub ApplySetVariables(cmdRef As ElvatiaToolPalette.CommandRef, drjtbw As AcadDrawing, tr As Transaction)
         If cmdRef.SetVariables <> StringTable.GetString27() Then
             Dim srcFls() As String = cmdRef.SetVariables.Split(ChrW(13))
             Commons1.ThisEditor.WriteMessage(StringTable.GetString150())
@@ -204,7 +204,7 @@ Public Class ucPaletteControl
     ''' matched by both freeze and thaw ends thawed, and one matched by both on and off ends off. A
     ''' failure on one layer is skipped silently and does not stop the others.
     ''' </summary>
-    Private Shared Sub checkVars(cmdRef As ElvatiaToolPalette.CommandRef, drjtbw As AcadDrawing, tr As Transaction)
+    Private Shared Sub SetLayerStates(cmdRef As ElvatiaToolPalette.CommandRef, drjtbw As AcadDrawing, tr As Transaction)
         'Turn on, turn off, freeze and thaw the requested layers
         Dim lyrTable As LayerTable = drjtbw.Layers(OpenMode.ForRead)
         Dim ltrs As List(Of LayerTableRecord)
@@ -214,7 +214,7 @@ Public Class ucPaletteControl
         If cmdRef.LayersOn <> StringTable.GetString27() Then
             aa = cmdRef.LayersOn.Split(Chr(59))
             For i = 0 To aa.Length - 1
-                ltrs = getLayerNames(aa(i), lyrTable, tr)
+                ltrs = GetMatchingLayers(aa(i), lyrTable, tr)
                 For Each lyrRcd In ltrs
                     Try
                         lyrRcd.IsOff = False
@@ -227,7 +227,7 @@ Public Class ucPaletteControl
         If cmdRef.LayersOff <> StringTable.GetString27() Then
             aa = cmdRef.LayersOff.Split(Chr(59))
             For i = 0 To aa.Length - 1
-                ltrs = getLayerNames(aa(i), lyrTable, tr)
+                ltrs = GetMatchingLayers(aa(i), lyrTable, tr)
                 For Each lyrRcd In ltrs
                     Try
                         lyrRcd.IsOff = True
@@ -240,7 +240,7 @@ Public Class ucPaletteControl
         If cmdRef.LayerFreeze <> StringTable.GetString27() Then
             aa = cmdRef.LayerFreeze.Split(Chr(59))
             For i = 0 To aa.Length - 1
-                ltrs = getLayerNames(aa(i), lyrTable, tr)
+                ltrs = GetMatchingLayers(aa(i), lyrTable, tr)
                 For Each lyrRcd In ltrs
                     Try
                         lyrRcd.IsFrozen = True
@@ -254,7 +254,7 @@ Public Class ucPaletteControl
         If cmdRef.LayersThaw <> StringTable.GetString27() Then
             aa = cmdRef.LayersThaw.Split(Chr(59))
             For i = 0 To aa.Length - 1
-                ltrs = getLayerNames(aa(i), lyrTable, tr)
+                ltrs = GetMatchingLayers(aa(i), lyrTable, tr)
                 For Each lyrRcd In ltrs
                     Try
                         lyrRcd.IsFrozen = False
@@ -273,7 +273,7 @@ Public Class ucPaletteControl
     ''' so the restore then only resets variables. A failed setting does not throw. Its name and
     ''' message are appended to resName, which RunCommand prints at the end.
     ''' </summary>
-    Private Shared Sub SendGeneralPropstoNull(cmdRef As ElvatiaToolPalette.CommandRef, drjtbw As AcadDrawing, ByRef resName As String)
+    Private Shared Sub ApplySetupProps(cmdRef As ElvatiaToolPalette.CommandRef, drjtbw As AcadDrawing, ByRef resName As String)
         If cmdRef.SetupProps IsNot Nothing AndAlso Not cmdRef.SetupProps.IsNothing() Then
             Dim tr As Transaction = drjtbw.Transaction
             mSaveProps = New SaveProps With {
@@ -412,7 +412,7 @@ Public Class ucPaletteControl
     ''' be escaped. An empty pattern, as from a trailing ';', matches no layer. Matches are upgraded
     ''' to write so the caller can change them.
     ''' </summary>
-    Private Shared Function getLayerNames(ln As String, lt As LayerTable, tr As Transaction) As List(Of LayerTableRecord)
+    Private Shared Function GetMatchingLayers(ln As String, lt As LayerTable, tr As Transaction) As List(Of LayerTableRecord)
         Dim lyrs As New List(Of LayerTableRecord)
         ln = ln.ToLower
         For Each id As Autodesk.AutoCAD.DatabaseServices.ObjectId In lt
@@ -432,7 +432,7 @@ Public Class ucPaletteControl
         Utils.SetFocusToDwgView()
     End Sub
 
-    Private Shared Sub setupPropsSetValueCheck(cmdRef As ElvatiaToolPalette.CommandRef)
+    Private Shared Sub SetHatchVariables(cmdRef As ElvatiaToolPalette.CommandRef)
         If cmdRef.InsertHatch IsNot Nothing AndAlso cmdRef.InsertHatch.PatternName <> StringTable.GetString27() Then
 
             restoreAcadWindow()

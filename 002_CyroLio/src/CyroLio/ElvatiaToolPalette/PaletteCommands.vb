@@ -55,9 +55,9 @@ Namespace CyroLio.ElvatiaToolPalette
 
             If KSResult.Status = PromptStatus.OK Then
                 If KSResult.StringResult = Ln.cmd_ChangeFocusUpdate_2021 Then 'Check result
-                    db_SetFocusRetry(True)
+                    SetFocusManually(True)
                 Else
-                    db_SetFocusRetry(False)
+                    SetFocusManually(False)
                 End If
             End If 'set flags
         End Sub
@@ -66,7 +66,7 @@ Namespace CyroLio.ElvatiaToolPalette
         ''' On sets setback to 2 and off sets it to 0. The choice is saved so it lasts across
         ''' sessions.
         ''' </summary>
-        Private Shared Sub db_SetFocusRetry(FlagStatus As Boolean)
+        Private Shared Sub SetFocusManually(FlagStatus As Boolean)
             If FlagStatus = True Then
                 ucPaletteControl.setback = 2
                 Global.My.Settings.SetFocusManually = True
@@ -157,7 +157,7 @@ Namespace CyroLio.ElvatiaToolPalette
                         ' and saved.
                         If osname Like Ln.cmd_ChangeFocusUpdate_6 Then
                             JTBW_AutoCAD.Commons1.ThisEditor.WriteMessage(vbLf & osname & Ln.cmd_ChangeFocusUpdate_3)
-                            db_SetFocusRetry(False)
+                            SetFocusManually(False)
                         End If
                         ' Building the palette uses 5 for manual focus, while the focus command
                         ' uses 2.
