@@ -311,7 +311,7 @@ Public Class AcadDrawingSource
                         ' The text after the first character must hold three numbers split by the
                         ' separator. Fewer parts, or a value over 255, throws and is caught,
                         ' leaving Nothing.
-                        Dim rgb As String() = CType(txcolor.Substring(1), String).Split(New String() {StringTable.GetString16()}, System.StringSplitOptions.None)
+                        Dim rgb As String() = txcolor.Substring(1).Split(New String() {StringTable.GetString16()}, System.StringSplitOptions.None)
                         Dim red As Byte = CByte(rgb(0))
                         Dim green As Byte = CByte(rgb(1))
                         Dim blue As Byte = CByte(rgb(2))

@@ -132,8 +132,7 @@ Public Class ucPaletteControl
                             ' DimScale is a flag. When it is set, the drawing's Dimscale replaces
                             ' the configured scale.
                             If .DimScale Then
-                                Dim scale As Double = drjtbw.Database.Dimscale
-                                InsertBlock(.BlockName, .SourceFile, drjtbw, .Rotation, scale)
+                                InsertBlock(.BlockName, .SourceFile, drjtbw, .Rotation, drjtbw.Database.Dimscale)
                             Else
                                 InsertBlock(.BlockName, .SourceFile, drjtbw, .Rotation, .Scale)
                             End If
@@ -301,9 +300,7 @@ Public Class ucPaletteControl
 
                 If .Color <> StringTable.GetString27() Then
                     Try
-                        Dim cc1 As Autodesk.AutoCAD.Colors.Color = _
-                            AcadDrawingSource.ColorFromString(.Color)
-                        drjtbw.Database.Cecolor = cc1
+                        drjtbw.Database.Cecolor = AcadDrawingSource.ColorFromString(.Color)
                     Catch ex As Exception
                         resName &= StringTable.GetString167() & .Color & StringTable.GetString156() & ex.Message
                     End Try
@@ -747,11 +744,7 @@ Public Class ucPaletteControl
         ' setback is read only here, so changing it needs a rebuild; SetBackChange does that.
         PanelButtonWr = New PanelOfButtonAutoWrap(pnButtons, setback > 0)
 
-        Dim mCmd As Button
-
         For i = 0 To pal.Count - 1
-            mCmd = New Button
-
             Try
 
                 Dim cd = pal(i)
@@ -824,9 +817,7 @@ Public Class ucPaletteControl
         If mViewMode = ViewMode.LargeIconWidthDesc OrElse mViewMode = ViewMode.SmallIconWithDesc OrElse mViewMode = ViewMode.MediumIconWidthDesc Then
 
             If desc <> StringTable.GetString27() AndAlso desc.ToUpper <> name.ToUpper Then
-                Dim seps As String = StringTable.GetString29()
-
-                ret.Text = name & StringTable.GetString26() & seps & StringTable.GetString26() & desc
+                ret.Text = name & StringTable.GetString26() & StringTable.GetString29() & StringTable.GetString26() & desc
             End If
         ElseIf tltp <> StringTable.GetString27() AndAlso tltp.ToUpper <> name.ToUpper Then
             mToolTip.SetToolTip(ret, tltp)

@@ -90,15 +90,11 @@ Namespace CyroLio.ElvatiaToolPalette
                 Exit Sub
             End If
 
-            Dim D = Main1.DataFolderPath
-
-
-            Dim OFD As System.Windows.Forms.OpenFileDialog = New System.Windows.Forms.OpenFileDialog With {.InitialDirectory = D, .Filter = Ln.cmd_selectdata_filter}
+            Dim OFD As System.Windows.Forms.OpenFileDialog = New System.Windows.Forms.OpenFileDialog With {.InitialDirectory = Main1.DataFolderPath, .Filter = Ln.cmd_selectdata_filter}
             Dim F As String
-            Dim v = OFD.ShowDialog()
             ' Cancelling keeps the previous folder and file, but the reload and the messages below
             ' still run.
-            If v = System.Windows.Forms.DialogResult.OK Then
+            If OFD.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 F = OFD.FileName
                 ' Folder and file name are stored separately, for example "D:\Data" and "lib.xml".
                 Main1.DataFolderPath = IO.Path.GetDirectoryName(F)
@@ -279,7 +275,7 @@ Namespace CyroLio.ElvatiaToolPalette
         ''' </summary>
         Public Shared Function AcadToolPaletteAlias([alias] As String) As String
             Dim origCode As String = Ln.Ld_Empty_str 'leave blank
-            Select Case [alias].ToString.ToUpper
+            Select Case [alias].ToUpper
 
                 Case Ln.ClassicAdefaultpaletteLOC 'default classic palette location
                     ' The locale follows the product LCID, for example 1033 gives "en-US".
