@@ -175,7 +175,7 @@ Public Class ucPaletteControl
     ''' </summary>
     Private Shared Sub ApplySetVariables(cmdRef As ElvatiaToolPalette.CommandRef, drjtbw As AcadDrawing, tr As Transaction)
         If cmdRef.SetVariables <> StringTable.GetString27() Then
-            Dim srcFls() As String = cmdRef.SetVariables.Split(ChrW(13))
+            Dim srcFls() As String = cmdRef.SetVariables.Split(ControlChars.Cr)
             Commons1.ThisEditor.WriteMessage(StringTable.GetString150())
             Dim spponti As Integer
             For Each nf As String In srcFls
