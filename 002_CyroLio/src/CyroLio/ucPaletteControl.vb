@@ -177,13 +177,13 @@ Public Class ucPaletteControl
         If cmdRef.SetVariables <> StringTable.GetString27() Then
             Dim srcFls() As String = cmdRef.SetVariables.Split(ControlChars.Cr)
             Commons1.ThisEditor.WriteMessage(StringTable.GetString150())
-            Dim spponti As Integer
+            Dim separatorIndex As Integer
             For Each nf As String In srcFls
                 If nf.Trim = StringTable.GetString27() Then Continue For
-                spponti = nf.IndexOf(StringTable.GetString151())
+                separatorIndex = nf.IndexOf(StringTable.GetString151())
                 Try
-                    Dim np As String = nf.Substring(0, spponti).Trim
-                    Dim nv As String = nf.Substring(spponti + 1).Trim
+                    Dim np As String = nf.Substring(0, separatorIndex).Trim
+                    Dim nv As String = nf.Substring(separatorIndex + 1).Trim
                     ' The variable's current value decides the quoting. String-typed variables get
                     ' StringTable.GetString44 on both sides, and other types are sent as written.
                     ' An unknown variable name throws here and is reported for that line only.
@@ -553,11 +553,11 @@ Public Class ucPaletteControl
         restoreAcadWindow()
         Utils.SetFocusToDwgView()
         Dim pp As Point3d
-        Dim acedParDocDat As PromptPointResult = Commons1.ThisEditor.GetPoint(StringTable.GetString192() & blkName & StringTable.GetString137())
+        Dim pointResult As PromptPointResult = Commons1.ThisEditor.GetPoint(StringTable.GetString192() & blkName & StringTable.GetString137())
 
         Try
-            If acedParDocDat.Status = PromptStatus.OK Then
-                pp = acedParDocDat.Value
+            If pointResult.Status = PromptStatus.OK Then
+                pp = pointResult.Value
                 ' GetPoint returns UCS coordinates, and the insertion expects WCS.
                 pp = Commons2.ToWCS(pp)
 
