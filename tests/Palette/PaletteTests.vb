@@ -54,7 +54,7 @@ Public Class PaletteTests
         PaletteDefs.Main.Reload()
         Window = New PaletteSet("P", "P", Guid.NewGuid)
         Dim view As New PaletteView
-        view.SetupLaoyout(Window)
+        view.SetupLayout(Window)
         Window.MinimumSize = view.MinimumSize + New Size(20, 0)
         Window.Add("P", view)
         Window.Dock = DockSides.Left
@@ -257,8 +257,8 @@ Public Class PaletteTests
         Defs.HomePalette = home
         Dim view = OpenPalette()
         Dim done = 0
-        Dim handler As md_Commands_2.RunCommandDoneEventHandler = Sub() done += 1
-        AddHandler md_Commands_2.RunCommandDone, handler
+        Dim handler As PaletteCommands.RunCommandDoneEventHandler = Sub() done += 1
+        AddHandler PaletteCommands.RunCommandDone, handler
         Try
             Click(view, "Wall")
             Assert.Equal({"Walls", "3", "Schedule"}, {"CLAYER", "CELTSCALE", "CTABLESTYLE"}.Select(AddressOf Var))
@@ -268,7 +268,7 @@ Public Class PaletteTests
             Assert.Null(Box)
             Assert.Equal(1, done)
         Finally
-            RemoveHandler md_Commands_2.RunCommandDone, handler
+            RemoveHandler PaletteCommands.RunCommandDone, handler
         End Try
         Assert.Equal({"0", "1", "Standard"}, {"CLAYER", "CELTSCALE", "CTABLESTYLE"}.Select(AddressOf Var))
         Assert.True(Db.Cecolor.IsByLayer)
@@ -292,7 +292,7 @@ Public Class PaletteTests
         ucPaletteControl.setback = 5
         view.m.SetBackChange()
         Assert.Equal(New Rectangle(5, 5, border.Width - 10, border.Height - 10), inner.Bounds)
-        Assert.True(view.m.PanelButtonWr.winx32_SetFocusManually)
+        Assert.True(view.m.PanelButtonWr.SetFocusManually)
         Dim button = Items(view).Single
         Dim colour = button.BackColor
         move(button, 3)
@@ -302,7 +302,7 @@ Public Class PaletteTests
         ucPaletteControl.setback = 0
         view.m.SetBackChange()
         Assert.Equal(New Rectangle(0, 0, border.Width, border.Height), inner.Bounds)
-        Assert.False(view.m.PanelButtonWr.winx32_SetFocusManually)
+        Assert.False(view.m.PanelButtonWr.SetFocusManually)
     End Sub
 
     <Fact>

@@ -75,9 +75,9 @@ Public Class ucPaletteControl
 
                 Toolbox.MessageBoxX.Lock(False)
 
-                checkVars(cmdRef, drjtbw, tr)
+                SetLayerStates(cmdRef, drjtbw, tr)
 
-                insertDWGFl(cmdRef, drjtbw, tr)
+                ApplySetVariables(cmdRef, drjtbw, tr)
 
                 Try
                     ' Opens the file through its shell association. A failure is shown, and the
@@ -94,7 +94,7 @@ Public Class ucPaletteControl
                 If cmdRef.InsertHatch IsNot Nothing AndAlso cmdRef.InsertHatch.PatternName <> StringTable.GetString27() Then
                     changeLayers = True
                     With cmdRef.InsertHatch
-                        ElvatiaToolPalette.md_Commands_2.AcadToolPaletteAliasRemover(.SourceFile)
+                        ElvatiaToolPalette.PaletteCommands.AcadToolPaletteAliasRemover(.SourceFile)
                     End With
                 End If
 
@@ -104,7 +104,7 @@ Public Class ucPaletteControl
 
                             Changedrawing = True
                             With cmdRef.InsertBlock
-                                ElvatiaToolPalette.md_Commands_2.AcadToolPaletteAliasRemover(.SourceFile)
+                                ElvatiaToolPalette.PaletteCommands.AcadToolPaletteAliasRemover(.SourceFile)
                             End With
                         End If
                     End With
@@ -116,7 +116,7 @@ Public Class ucPaletteControl
                 If Changedrawing OrElse changeLayers OrElse cmdRef.MacroScript <> StringTable.GetString27() Then
 
 
-                    SendGeneralPropstoNull(cmdRef, drjtbw, resName)
+                    ApplySetupProps(cmdRef, drjtbw, resName)
 
                 End If
 
@@ -124,7 +124,7 @@ Public Class ucPaletteControl
                 ' after the commit.
                 If changeLayers AndAlso cmdRef.MacroScript = StringTable.GetString27() Then cmdRef.MacroScript = StringTable.GetString145()
 
-                setupPropsSetValueCheck(cmdRef)
+                SetHatchVariables(cmdRef)
 
                 If Changedrawing Then
                     With cmdRef.InsertBlock
@@ -132,8 +132,7 @@ Public Class ucPaletteControl
                             ' DimScale is a flag. When it is set, the drawing's Dimscale replaces
                             ' the configured scale.
                             If .DimScale Then
-                                Dim scale As Double = drjtbw.Database.Dimscale
-                                InsertBlock(.BlockName, .SourceFile, drjtbw, .Rotation, scale)
+                                InsertBlock(.BlockName, .SourceFile, drjtbw, .Rotation, drjtbw.Database.Dimscale)
                             Else
                                 InsertBlock(.BlockName, .SourceFile, drjtbw, .Rotation, .Scale)
                             End If
@@ -163,7 +162,7 @@ Public Class ucPaletteControl
         AcEdCall.acedPostCommand("FENROTORToolPalettes" & vbCr)
 
 
-        ' resName collects the failures from SendGeneralPropstoNull. It is empty when everything
+        ' resName collects the failures from ApplySetupProps. It is empty when everything
         ' applied.
         If resName <> StringTable.GetString27() Then Commons1.ThisEditor.WriteMessage(resName & StringTable.GetString26())
 
@@ -174,17 +173,17 @@ Public Class ucPaletteControl
     ''' its leading LF, which Trim removes; for example, "A=1\r\nB=2" gives "A=1" and "\nB=2". An
     ''' empty line is skipped, and a line without the separator is reported like an unknown name.
     ''' </summary>
-    Private Shared Sub insertDWGFl(cmdRef As ElvatiaToolPalette.CommandRef, drjtbw As AcadDrawing, tr As Transaction)
+    Private Shared Sub ApplySetVariables(cmdRef As ElvatiaToolPalette.CommandRef, drjtbw As AcadDrawing, tr As Transaction)
         If cmdRef.SetVariables <> StringTable.GetString27() Then
-            Dim srcFls() As String = cmdRef.SetVariables.Split(ChrW(13))
+            Dim srcFls() As String = cmdRef.SetVariables.Split(ControlChars.Cr)
             Commons1.ThisEditor.WriteMessage(StringTable.GetString150())
-            Dim spponti As Integer
+            Dim separatorIndex As Integer
             For Each nf As String In srcFls
                 If nf.Trim = StringTable.GetString27() Then Continue For
-                spponti = nf.IndexOf(StringTable.GetString151())
+                separatorIndex = nf.IndexOf(StringTable.GetString151())
                 Try
-                    Dim np As String = nf.Substring(0, spponti).Trim
-                    Dim nv As String = nf.Substring(spponti + 1).Trim
+                    Dim np As String = nf.Substring(0, separatorIndex).Trim
+                    Dim nv As String = nf.Substring(separatorIndex + 1).Trim
                     ' The variable's current value decides the quoting. String-typed variables get
                     ' StringTable.GetString44 on both sides, and other types are sent as written.
                     ' An unknown variable name throws here and is reported for that line only.
@@ -204,7 +203,7 @@ Public Class ucPaletteControl
     ''' matched by both freeze and thaw ends thawed, and one matched by both on and off ends off. A
     ''' failure on one layer is skipped silently and does not stop the others.
     ''' </summary>
-    Private Shared Sub checkVars(cmdRef As ElvatiaToolPalette.CommandRef, drjtbw As AcadDrawing, tr As Transaction)
+    Private Shared Sub SetLayerStates(cmdRef As ElvatiaToolPalette.CommandRef, drjtbw As AcadDrawing, tr As Transaction)
         'Turn on, turn off, freeze and thaw the requested layers
         Dim lyrTable As LayerTable = drjtbw.Layers(OpenMode.ForRead)
         Dim ltrs As List(Of LayerTableRecord)
@@ -214,7 +213,7 @@ Public Class ucPaletteControl
         If cmdRef.LayersOn <> StringTable.GetString27() Then
             aa = cmdRef.LayersOn.Split(Chr(59))
             For i = 0 To aa.Length - 1
-                ltrs = getLayerNames(aa(i), lyrTable, tr)
+                ltrs = GetMatchingLayers(aa(i), lyrTable, tr)
                 For Each lyrRcd In ltrs
                     Try
                         lyrRcd.IsOff = False
@@ -227,7 +226,7 @@ Public Class ucPaletteControl
         If cmdRef.LayersOff <> StringTable.GetString27() Then
             aa = cmdRef.LayersOff.Split(Chr(59))
             For i = 0 To aa.Length - 1
-                ltrs = getLayerNames(aa(i), lyrTable, tr)
+                ltrs = GetMatchingLayers(aa(i), lyrTable, tr)
                 For Each lyrRcd In ltrs
                     Try
                         lyrRcd.IsOff = True
@@ -240,7 +239,7 @@ Public Class ucPaletteControl
         If cmdRef.LayerFreeze <> StringTable.GetString27() Then
             aa = cmdRef.LayerFreeze.Split(Chr(59))
             For i = 0 To aa.Length - 1
-                ltrs = getLayerNames(aa(i), lyrTable, tr)
+                ltrs = GetMatchingLayers(aa(i), lyrTable, tr)
                 For Each lyrRcd In ltrs
                     Try
                         lyrRcd.IsFrozen = True
@@ -254,7 +253,7 @@ Public Class ucPaletteControl
         If cmdRef.LayersThaw <> StringTable.GetString27() Then
             aa = cmdRef.LayersThaw.Split(Chr(59))
             For i = 0 To aa.Length - 1
-                ltrs = getLayerNames(aa(i), lyrTable, tr)
+                ltrs = GetMatchingLayers(aa(i), lyrTable, tr)
                 For Each lyrRcd In ltrs
                     Try
                         lyrRcd.IsFrozen = False
@@ -273,7 +272,7 @@ Public Class ucPaletteControl
     ''' so the restore then only resets variables. A failed setting does not throw. Its name and
     ''' message are appended to resName, which RunCommand prints at the end.
     ''' </summary>
-    Private Shared Sub SendGeneralPropstoNull(cmdRef As ElvatiaToolPalette.CommandRef, drjtbw As AcadDrawing, ByRef resName As String)
+    Private Shared Sub ApplySetupProps(cmdRef As ElvatiaToolPalette.CommandRef, drjtbw As AcadDrawing, ByRef resName As String)
         If cmdRef.SetupProps IsNot Nothing AndAlso Not cmdRef.SetupProps.IsNothing() Then
             Dim tr As Transaction = drjtbw.Transaction
             mSaveProps = New SaveProps With {
@@ -301,9 +300,7 @@ Public Class ucPaletteControl
 
                 If .Color <> StringTable.GetString27() Then
                     Try
-                        Dim cc1 As Autodesk.AutoCAD.Colors.Color = _
-                            AcadDrawingSource.ColorFromString(.Color)
-                        drjtbw.Database.Cecolor = cc1
+                        drjtbw.Database.Cecolor = AcadDrawingSource.ColorFromString(.Color)
                     Catch ex As Exception
                         resName &= StringTable.GetString167() & .Color & StringTable.GetString156() & ex.Message
                     End Try
@@ -412,7 +409,7 @@ Public Class ucPaletteControl
     ''' be escaped. An empty pattern, as from a trailing ';', matches no layer. Matches are upgraded
     ''' to write so the caller can change them.
     ''' </summary>
-    Private Shared Function getLayerNames(ln As String, lt As LayerTable, tr As Transaction) As List(Of LayerTableRecord)
+    Private Shared Function GetMatchingLayers(ln As String, lt As LayerTable, tr As Transaction) As List(Of LayerTableRecord)
         Dim lyrs As New List(Of LayerTableRecord)
         ln = ln.ToLower
         For Each id As Autodesk.AutoCAD.DatabaseServices.ObjectId In lt
@@ -432,7 +429,7 @@ Public Class ucPaletteControl
         Utils.SetFocusToDwgView()
     End Sub
 
-    Private Shared Sub setupPropsSetValueCheck(cmdRef As ElvatiaToolPalette.CommandRef)
+    Private Shared Sub SetHatchVariables(cmdRef As ElvatiaToolPalette.CommandRef)
         If cmdRef.InsertHatch IsNot Nothing AndAlso cmdRef.InsertHatch.PatternName <> StringTable.GetString27() Then
 
             restoreAcadWindow()
@@ -556,11 +553,11 @@ Public Class ucPaletteControl
         restoreAcadWindow()
         Utils.SetFocusToDwgView()
         Dim pp As Point3d
-        Dim acedParDocDat As PromptPointResult = Commons1.ThisEditor.GetPoint(StringTable.GetString192() & blkName & StringTable.GetString137())
+        Dim pointResult As PromptPointResult = Commons1.ThisEditor.GetPoint(StringTable.GetString192() & blkName & StringTable.GetString137())
 
         Try
-            If acedParDocDat.Status = PromptStatus.OK Then
-                pp = acedParDocDat.Value
+            If pointResult.Status = PromptStatus.OK Then
+                pp = pointResult.Value
                 ' GetPoint returns UCS coordinates, and the insertion expects WCS.
                 pp = Commons2.ToWCS(pp)
 
@@ -638,12 +635,12 @@ Public Class ucPaletteControl
 
     Public Event CommandDefClick(cmdDef As ElvatiaToolPalette.CommandDef, cmdRef As ElvatiaToolPalette.CommandRef)
 
-    Public WithEvents PanelButtonWr As PanelOfButtoAutoWrap
+    Public WithEvents PanelButtonWr As PanelOfButtonAutoWrap
     ''' <summary>
     ''' Reference to the panel who contain the headers of the palette
     ''' </summary>
     ''' <remarks></remarks>
-    Public PanelWHeader As PanelOfButtoAutoWrap
+    Public PanelWHeader As PanelOfButtonAutoWrap
 
     Private Const TopHeader As Integer = 10
     Private Const TopButtons As Integer = 10
@@ -742,16 +739,12 @@ Public Class ucPaletteControl
             pnHeaders.Height = 40
         End If
 
-        PanelWHeader = New PanelOfButtoAutoWrap(pnHeaders, False)
+        PanelWHeader = New PanelOfButtonAutoWrap(pnHeaders, False)
 
         ' setback is read only here, so changing it needs a rebuild; SetBackChange does that.
-        PanelButtonWr = New PanelOfButtoAutoWrap(pnButtons, setback > 0)
-
-        Dim mCmd As Button
+        PanelButtonWr = New PanelOfButtonAutoWrap(pnButtons, setback > 0)
 
         For i = 0 To pal.Count - 1
-            mCmd = New Button
-
             Try
 
                 Dim cd = pal(i)
@@ -824,9 +817,7 @@ Public Class ucPaletteControl
         If mViewMode = ViewMode.LargeIconWidthDesc OrElse mViewMode = ViewMode.SmallIconWithDesc OrElse mViewMode = ViewMode.MediumIconWidthDesc Then
 
             If desc <> StringTable.GetString27() AndAlso desc.ToUpper <> name.ToUpper Then
-                Dim seps As String = StringTable.GetString29()
-
-                ret.Text = name & StringTable.GetString26() & seps & StringTable.GetString26() & desc
+                ret.Text = name & StringTable.GetString26() & StringTable.GetString29() & StringTable.GetString26() & desc
             End If
         ElseIf tltp <> StringTable.GetString27() AndAlso tltp.ToUpper <> name.ToUpper Then
             mToolTip.SetToolTip(ret, tltp)

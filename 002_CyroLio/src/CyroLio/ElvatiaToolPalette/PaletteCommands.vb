@@ -11,7 +11,7 @@ Namespace CyroLio.ElvatiaToolPalette
     ''' <summary>
     ''' Commands for the tool palette and helpers for palette selection and path aliases.
     ''' </summary>
-    Public Class md_Commands_2
+    Public Class PaletteCommands
         Friend Shared MainPalette As PaletteSet
         Friend Shared PaletteControl As PaletteView
         ''' <summary>
@@ -25,17 +25,17 @@ Namespace CyroLio.ElvatiaToolPalette
         ''' gives 24.3 and passes a maximum of 25.1. A missing or non-numeric value returns False.
         ''' </summary>
         Public Shared Function ValidCadVersion(maxversion As Double) As Boolean
-            Dim vaild As Boolean = False
+            Dim valid As Boolean = False
             Dim ver = Autodesk.AutoCAD.ApplicationServices.Core.Application.GetSystemVariable("ACADVER")
             If ver IsNot Nothing Then
                 Dim val As Double
                 If Double.TryParse(ver.ToString.Substring(0, 4), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, val) Then
                     If val <= maxversion Then
-                        vaild = True
+                        valid = True
                     End If
                 End If
             End If
-            Return vaild
+            Return valid
         End Function
 
 
@@ -55,9 +55,9 @@ Namespace CyroLio.ElvatiaToolPalette
 
             If KSResult.Status = PromptStatus.OK Then
                 If KSResult.StringResult = Ln.cmd_ChangeFocusUpdate_2021 Then 'Check result
-                    db_SetFocusRetry(True)
+                    SetFocusManually(True)
                 Else
-                    db_SetFocusRetry(False)
+                    SetFocusManually(False)
                 End If
             End If 'set flags
         End Sub
@@ -66,7 +66,7 @@ Namespace CyroLio.ElvatiaToolPalette
         ''' On sets setback to 2 and off sets it to 0. The choice is saved so it lasts across
         ''' sessions.
         ''' </summary>
-        Private Shared Sub db_SetFocusRetry(FlagStatus As Boolean)
+        Private Shared Sub SetFocusManually(FlagStatus As Boolean)
             If FlagStatus = True Then
                 ucPaletteControl.setback = 2
                 Global.My.Settings.SetFocusManually = True
@@ -90,15 +90,11 @@ Namespace CyroLio.ElvatiaToolPalette
                 Exit Sub
             End If
 
-            Dim D = Main1.DataFolderPath
-
-
-            Dim OFD As System.Windows.Forms.OpenFileDialog = New System.Windows.Forms.OpenFileDialog With {.InitialDirectory = D, .Filter = Ln.cmd_selectdata_filter}
+            Dim OFD As System.Windows.Forms.OpenFileDialog = New System.Windows.Forms.OpenFileDialog With {.InitialDirectory = Main1.DataFolderPath, .Filter = Ln.cmd_selectdata_filter}
             Dim F As String
-            Dim v = OFD.ShowDialog()
             ' Cancelling keeps the previous folder and file, but the reload and the messages below
             ' still run.
-            If v = System.Windows.Forms.DialogResult.OK Then
+            If OFD.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
                 F = OFD.FileName
                 ' Folder and file name are stored separately, for example "D:\Data" and "lib.xml".
                 Main1.DataFolderPath = IO.Path.GetDirectoryName(F)
@@ -157,7 +153,7 @@ Namespace CyroLio.ElvatiaToolPalette
                         ' and saved.
                         If osname Like Ln.cmd_ChangeFocusUpdate_6 Then
                             JTBW_AutoCAD.Commons1.ThisEditor.WriteMessage(vbLf & osname & Ln.cmd_ChangeFocusUpdate_3)
-                            db_SetFocusRetry(False)
+                            SetFocusManually(False)
                         End If
                         ' Building the palette uses 5 for manual focus, while the focus command
                         ' uses 2.
@@ -175,7 +171,7 @@ Namespace CyroLio.ElvatiaToolPalette
                         MainPalette.Icon = New System.Drawing.Icon(IO.Path.Combine(Global.My.Application.Info.DirectoryPath, "Resources\tools.ico"))
 
                         PaletteControl = New PaletteView ' our custom user control
-                        PaletteControl.SetupLaoyout(MainPalette)
+                        PaletteControl.SetupLayout(MainPalette)
                         Dim s = PaletteControl.MinimumSize
                         ' The palette set is kept 20 pixels wider than the control's minimum.
                         s.Width += 20
@@ -279,7 +275,7 @@ Namespace CyroLio.ElvatiaToolPalette
         ''' </summary>
         Public Shared Function AcadToolPaletteAlias([alias] As String) As String
             Dim origCode As String = Ln.Ld_Empty_str 'leave blank
-            Select Case [alias].ToString.ToUpper
+            Select Case [alias].ToUpper
 
                 Case Ln.ClassicAdefaultpaletteLOC 'default classic palette location
                     ' The locale follows the product LCID, for example 1033 gives "en-US".
