@@ -1,7 +1,7 @@
 Namespace CyroLio
 Public Class frmSetupBlock
 
-    Private Sub frmAlignDistPickObjs_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSetupBlock_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
     Public Function LoadData(ByRef cmdIns As CyroLio.ElvatiaToolPalette.cmdInsertBlock, ByVal parentForm As Windows.Forms.Form) As Windows.Forms.DialogResult
 
@@ -13,8 +13,8 @@ Public Class frmSetupBlock
 
         ' Runs the validators once so the loaded values show in their normalized form before the
         ' user edits them.
-        Call txScale_Validated(ScaleTextBox, Nothing)
-        Call txRotation_Validated(RotationTextBox, Nothing)
+        Call ScaleTextBox_Validated(ScaleTextBox, Nothing)
+        Call RotationTextBox_Validated(RotationTextBox, Nothing)
 
         Me.DimScaleCheckBox.Checked = cmdIns.DimScale
 
@@ -25,7 +25,7 @@ Public Class frmSetupBlock
         Else
             ' Shows the missing-file warning at load time, not only after the path box loses
             ' focus.
-            Call txtDwgPath_Validated(Nothing, Nothing)
+            Call SourceFileTextBox_Validated(Nothing, Nothing)
         End If
 
         ' Nothing is written back to cmdIns unless the dialog closes with OK.
@@ -60,7 +60,7 @@ Public Class frmSetupBlock
         Return resultDR
 
     End Function
-    Private Sub txtDwgPath_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SourceFileTextBox.Validated
+    Private Sub SourceFileTextBox_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SourceFileTextBox.Validated
         If IO.File.Exists(Me.SourceFileTextBox.Text) Then
             Me.MissingFileLabel.Visible = False
         Else
@@ -68,7 +68,7 @@ Public Class frmSetupBlock
         End If
     End Sub
 
-    Private Sub cmdBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseButton.Click
+    Private Sub BrowseButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseButton.Click
         Dim op As New OpenFileDialog
         op.RestoreDirectory = False
 
@@ -79,16 +79,16 @@ Public Class frmSetupBlock
         End If
     End Sub
 
-    Private Sub chCurrentDrawing_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CurrentDrawingCheckBox.CheckedChanged
+    Private Sub CurrentDrawingCheckBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CurrentDrawingCheckBox.CheckedChanged
         Me.SourceFileTextBox.Enabled = Not Me.CurrentDrawingCheckBox.Checked
         Me.BrowseButton.Enabled = Me.SourceFileTextBox.Enabled
     End Sub
 
-    Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
+    Private Sub CancelButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
         Me.Hide()
     End Sub
 
-    Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
+    Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
         ' The OK button has no DialogResult of its own, so it is set here; hiding the form then
         ' ends ShowDialog.
         Me.DialogResult = Windows.Forms.DialogResult.OK
@@ -96,7 +96,7 @@ Public Class frmSetupBlock
         Me.Hide()
     End Sub
 
-    Private Sub txScale_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScaleTextBox.Validated
+    Private Sub ScaleTextBox_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScaleTextBox.Validated
         Try
             Me.ScaleTextBox.Text = Val(Me.ScaleTextBox.Text).ToString(Globalization.CultureInfo.InvariantCulture)
         Catch ex As Exception
@@ -107,7 +107,7 @@ Public Class frmSetupBlock
         If Me.ScaleTextBox.Text = FENROTORObjectNames.Error_In_Text Then Me.ScaleTextBox.Text = FENROTORObjectNames.Top_End_Cap_Plate_Multiplier_Default_Value
     End Sub
 
-    Private Sub txRotation_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotationTextBox.Validated
+    Private Sub RotationTextBox_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RotationTextBox.Validated
         Try
             Me.RotationTextBox.Text = Val(Me.RotationTextBox.Text).ToString(Globalization.CultureInfo.InvariantCulture)
         Catch ex As Exception
@@ -115,7 +115,7 @@ Public Class frmSetupBlock
         End Try
     End Sub
 
-    Private Sub chDimScale_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DimScaleCheckBox.CheckedChanged
+    Private Sub DimScaleCheckBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DimScaleCheckBox.CheckedChanged
         ' The scale value is still saved on OK while this box is disabled.
         Me.ScaleTextBox.Enabled = Not Me.DimScaleCheckBox.Checked
         Me.ScaleLabel.Enabled = Me.ScaleTextBox.Enabled

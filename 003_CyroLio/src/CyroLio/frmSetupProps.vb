@@ -37,12 +37,12 @@ Public Class frmSetupProps
         LineWeightCombo.Text = AcadDrawingSource.LineWeightToString(cmdIns.LineWeight)
         ' Runs the validation handlers by hand after the texts are set, so stored "none" values
         ' show as the not-set marker before the dialog opens.
-        txScale_Validated(ScaleBox, Nothing)
-        cbLayer_Validated(LayerCombo, Nothing)
-        cbLayer_Validated(LinetypeCombo, Nothing)
-        cbLayer_Validated(TextStyleCombo, Nothing)
-        cbLayer_Validated(DimStyleCombo, Nothing)
-        cbLayer_Validated(MLeaderStyleCombo, Nothing)
+        ScaleBox_Validated(ScaleBox, Nothing)
+        StyleCombo_Validated(LayerCombo, Nothing)
+        StyleCombo_Validated(LinetypeCombo, Nothing)
+        StyleCombo_Validated(TextStyleCombo, Nothing)
+        StyleCombo_Validated(DimStyleCombo, Nothing)
+        StyleCombo_Validated(MLeaderStyleCombo, Nothing)
         m_color = AcadDrawingSource.ColorFromString(cmdIns.Color)
         DisplayColor()
         Dim resp = ShowDialog(parentForm)
@@ -92,17 +92,17 @@ Public Class frmSetupProps
     End Function
 
 
-    Private Sub cmdCancel_Click(sender As Object, e As EventArgs) Handles CancelButton.Click
+    Private Sub CancelButton_Click(sender As Object, e As EventArgs) Handles CancelButton.Click
         Me.Hide()
     End Sub
 
-    Private Sub cmdOK_Click(sender As Object, e As EventArgs) Handles OkButton.Click
+    Private Sub OkButton_Click(sender As Object, e As EventArgs) Handles OkButton.Click
         ' Set before Hide so that ShowDialog in LoadData returns OK.
         DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 
-    Private Sub txScale_Validated(sender As Object, e As EventArgs) Handles ScaleBox.Validated
+    Private Sub ScaleBox_Validated(sender As Object, e As EventArgs) Handles ScaleBox.Validated
         Try
             ' Val reads leading digits and gives 0 for text it cannot parse; Abs turns "-2.5" into
             ' 2.5.
@@ -116,7 +116,7 @@ Public Class frmSetupProps
         End If
     End Sub
 
-    Private Sub cbLayer_Validated(sender As Object, e As EventArgs) Handles DimStyleCombo.Validated,
+    Private Sub StyleCombo_Validated(sender As Object, e As EventArgs) Handles DimStyleCombo.Validated,
         LayerCombo.Validated, LinetypeCombo.Validated, TextStyleCombo.Validated, MLeaderStyleCombo.Validated
         Dim cb = DirectCast(sender, ComboBox)
         If cb IsNot Nothing Then
@@ -127,7 +127,7 @@ Public Class frmSetupProps
         End If
     End Sub
 
-    Private Sub cmdColor_Click(sender As Object, e As EventArgs) Handles ColorButton.Click
+    Private Sub ColorButton_Click(sender As Object, e As EventArgs) Handles ColorButton.Click
         Dim dlg As New Autodesk.AutoCAD.Windows.ColorDialog
         If Not m_color Is Nothing Then
             dlg.Color = m_color
@@ -166,7 +166,7 @@ Public Class frmSetupProps
         End If
     End Sub
 
-    Private Sub cmdClear_Click(sender As Object, e As EventArgs) Handles ClearColorButton.Click
+    Private Sub ClearColorButton_Click(sender As Object, e As EventArgs) Handles ClearColorButton.Click
         ' Nothing means the color is left unset.
         m_color = Nothing
         DisplayColor()
