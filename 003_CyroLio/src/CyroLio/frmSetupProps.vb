@@ -4,18 +4,12 @@ Public Class frmSetupProps
     Private m_color As Autodesk.AutoCAD.Colors.Color
 
     Private Sub LoadLists()
-        Dim m_Layers = AcadDrawingSource.GetCurrentDrawing.GetLayerList
-        AddToStyleList(m_Layers, LayerCombo)
-        Dim m_Linetypes = AcadDrawingSource.GetCurrentDrawing.GetLinetypeList
-        AddToStyleList(m_Linetypes, LinetypeCombo)
-        Dim m_TextStyles = AcadDrawingSource.GetCurrentDrawing.GetTextStyleList
-        AddToStyleList(m_TextStyles, TextStyleCombo)
-        Dim m_DimStyles = AcadDrawingSource.GetCurrentDrawing.GetDimStyleList
-        AddToStyleList(m_DimStyles, DimStyleCombo)
-        Dim m_MleaderStyles = AcadDrawingSource.GetCurrentDrawing.GetMLeaderStyleList
-        AddToStyleList(m_MleaderStyles, MLeaderStyleCombo)
-        Dim m_LineWeightList = AcadDrawingSource.GetLineWeightList
-        AddToStyleList(m_LineWeightList, LineWeightCombo)
+        AddToStyleList(AcadDrawingSource.GetCurrentDrawing.GetLayerList, LayerCombo)
+        AddToStyleList(AcadDrawingSource.GetCurrentDrawing.GetLinetypeList, LinetypeCombo)
+        AddToStyleList(AcadDrawingSource.GetCurrentDrawing.GetTextStyleList, TextStyleCombo)
+        AddToStyleList(AcadDrawingSource.GetCurrentDrawing.GetDimStyleList, DimStyleCombo)
+        AddToStyleList(AcadDrawingSource.GetCurrentDrawing.GetMLeaderStyleList, MLeaderStyleCombo)
+        AddToStyleList(AcadDrawingSource.GetLineWeightList, LineWeightCombo)
     End Sub
 
     Private Sub AddToStyleList(styleList As List(Of String), cb As ComboBox)
@@ -84,8 +78,7 @@ Public Class frmSetupProps
             If LineWeightCombo.Text = Constants.cItemNotSet Then
                 cmdIns.LineWeight = -100
             Else
-                Dim lineW = AcadDrawingSource.LineWeightFromString(LineWeightCombo.Text)
-                cmdIns.LineWeight = lineW
+                cmdIns.LineWeight = AcadDrawingSource.LineWeightFromString(LineWeightCombo.Text)
             End If
         End If
         Return resp
