@@ -134,8 +134,8 @@ Friend Class PaletteEditorForm2
                 ' References to a deleted definition are removed from pt as well, and their rows
                 ' are collected for removal.
                 For Each palref_ref In palref.AllReferences()
-                    RowsToRemove.Add(ShowPaletteAsDataGridviewRow(CType(palref_ref, PaletteDef)))
-                    pt.Remove(CType(palref_ref, PaletteDef))
+                    RowsToRemove.Add(ShowPaletteAsDataGridviewRow(palref_ref))
+                    pt.Remove(palref_ref)
                 Next
             End If
         Next
@@ -189,7 +189,7 @@ Friend Class PaletteEditorForm2
     Private Sub EditPaletteOrRefCommandMenuItem_Click(ByVal palref As PaletteRef, ByVal list As List(Of CommandDef))
         Me.Hide()
         If LayoutStore.EditPaletteCommands(palref, Nothing) = System.Windows.Forms.DialogResult.OK Then
-            Me.PaletteEditor.ShowPalette(CType(palref, PaletteDef))
+            Me.PaletteEditor.ShowPalette(palref)
         End If
         MyBase.Show()
     End Sub
@@ -287,13 +287,13 @@ Friend Class PaletteEditorForm2
             Dim reference As New PaletteRef(palrefdef.Name & StringTable.GetString86(), palrefdef)
 
             If Not palrefref Is Nothing Then
-                reference.CopyItemsFrom(CType(palrefref, PaletteDef))
-                CType(reference, PaletteDef).Description = CType(palrefref, PaletteDef).Description
-                CType(reference, PaletteDef).Group.SetKeys(CType(palrefref, PaletteDef).Group.Keys)
+                reference.CopyItemsFrom(palrefref)
+                reference.Description = palrefref.Description
+                reference.Group.SetKeys(palrefref.Group.Keys)
             End If
 
             row = LayoutStore.InsertRowAfterSelection(Me.Grid, True)
-            CreateRowFrom(CType(reference, PaletteDef), row)
+            CreateRowFrom(reference, row)
             Me.Grid.ClearSelection()
             row.Selected = True
             Me.lb_filtertext()
@@ -331,9 +331,9 @@ Friend Class PaletteEditorForm2
                 pt.HomePaletteGroupKey = 0
             End If
         ElseIf Not palrefref Is Nothing Then
-            pt.HomePalette = CType(palrefref, PaletteDef)
-            If CType(palrefref, PaletteDef).Group.Keys.Count > 0 Then
-                pt.HomePaletteGroupKey = CType(palrefref, PaletteDef).Group.Keys(0)
+            pt.HomePalette = palrefref
+            If palrefref.Group.Keys.Count > 0 Then
+                pt.HomePaletteGroupKey = palrefref.Group.Keys(0)
             Else
                 pt.HomePaletteGroupKey = 0
             End If
@@ -681,10 +681,10 @@ Friend Class PaletteEditorForm2
                 If palette.IsPaletteDefinition Then
                     For Each reference As PaletteRef In references
                         If reference.PaletteDefOrg Is palette Then
-                            CreateNewRow(CType(reference, PaletteDef), index)
+                            CreateNewRow(reference, index)
                             MessageBoxX.NextStepForward(1, Nothing)
                             index += 1
-                            added.Add(CType(reference, PaletteDef))
+                            added.Add(reference)
                         End If
                     Next
                 End If
@@ -774,7 +774,7 @@ Friend Class PaletteEditorForm2
                 End If
             Else
                 Try
-                    palette = DirectCast(pt, System.Collections.ObjectModel.KeyedCollection(Of String, PaletteDef))(key)
+                    palette = pt(key)
                 Catch ex As Exception
                     palette = Nothing
                 End Try
@@ -815,7 +815,7 @@ Friend Class PaletteEditorForm2
                         palette = New PaletteDef(StringTable.GetString26(), pt)
                     Else
                         key = CStr(cell.Value)
-                        palette = DirectCast(pt, System.Collections.ObjectModel.KeyedCollection(Of String, PaletteDef))(key)
+                        palette = pt(key)
                     End If
                 Catch ex As Exception
                     Dim message As String = StringTable.GetString193()
