@@ -8,13 +8,13 @@ Friend Class PaletteEditorForm2
     ''' Only one editor exists at a time. A visible instance is returned as is; a hidden one is
     ''' closed and replaced, so a hidden form's state is never reused.
     ''' </summary>
-    Private Shared mInvokingForm As PaletteEditorForm2
+    Private Shared mInstance As PaletteEditorForm2
     Public Shared Function GetInstance() As PaletteEditorForm2
-        If mInvokingForm Is Nothing OrElse mInvokingForm.Visible = False Then
-            If Not mInvokingForm Is Nothing Then mInvokingForm.Close()
-            mInvokingForm = New PaletteEditorForm2
+        If mInstance Is Nothing OrElse mInstance.Visible = False Then
+            If Not mInstance Is Nothing Then mInstance.Close()
+            mInstance = New PaletteEditorForm2
         End If
-        Return mInvokingForm
+        Return mInstance
     End Function
     ''' <summary>
     ''' The constructor is private, so GetInstance is the only way to get a form. The side-panel
@@ -41,10 +41,10 @@ Friend Class PaletteEditorForm2
 #Region "fields"
     Private Shared mLogTexts As New List(Of LogTexts)
     Dim listdata As List(Of PaletteDef)
-    Private mpaletteditor As PaletteDef
-    Private datagrid As datagridSpreadsheet
-    Private pt As PaletteDefs
-    Private cb As clsNameValues_Col
+    Private shownPalette As PaletteDef
+    Private spreadSheet As datagridSpreadsheet
+    Private defs As PaletteDefs
+    Private groupColumnHelper As clsNameValues_Col
     Dim cellstyleHomePalette As DataGridViewCellStyle
     Dim cellstyleBold As DataGridViewCellStyle
     Dim cellstyleNormal As DataGridViewCellStyle
@@ -61,21 +61,21 @@ Friend Class PaletteEditorForm2
     Private Sub DataGridView1_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Grid.SelectionChanged
         If filtermute Then Exit Sub
         Try
-            Dim row As DataGridViewRow = Me.datagrid.SelectedRows(Nothing).Item(0)
+            Dim row As DataGridViewRow = Me.spreadSheet.SelectedRows(Nothing).Item(0)
             If (row.Index = 0) OrElse (row.IsNewRow) Then Exit Try
             Dim palref As PaletteDef = PaletteFromRow(row, False)
-            ' This runs before mpaletteditor is reassigned, so the comparison in
+            ' This runs before shownPalette is reassigned, so the comparison in
             ' DataGridView1_CellEndEdit still sees the previous palette and shows the newly
             ' selected one in the side panel.
             DataGridView1_CellEndEdit(Nothing, Nothing)
-            Me.mpaletteditor = palref
+            Me.shownPalette = palref
             ' A row selected by code is not the current row, which the call above shows.
             If Not PaletteEditor._palette Is palref Then PaletteEditor.ShowPalette(palref)
         Catch ex As Exception
         End Try
     End Sub
     ''' <summary>
-    ''' Also raised by datagrid.Modified. Pushes the current row's name and description into its
+    ''' Also raised by spreadSheet.Modified. Pushes the current row's name and description into its
     ''' palette and refreshes the side panel only as far as needed. A different palette is shown in
     ''' full, a changed name only updates the label, and a changed description redraws the palette.
     ''' </summary>
@@ -83,7 +83,7 @@ Friend Class PaletteEditorForm2
         If filtermute Then Exit Sub
         Dim activerow As DataGridViewRow = Nothing
         activerow = Grid.CurrentRow
-        If Not activerow Is Nothing AndAlso Not activerow.IsNewRow AndAlso Not activerow Is datagrid.filterrow Then
+        If Not activerow Is Nothing AndAlso Not activerow.IsNewRow AndAlso Not activerow Is spreadSheet.filterrow Then
             Dim cell_NameCol As DataGridViewCell = activerow.Cells(NameColumn.Index)
             Dim cell_DescCol As DataGridViewCell = activerow.Cells(DescriptionColumn.Index)
             Dim palref As PaletteDef
@@ -99,16 +99,16 @@ Friend Class PaletteEditorForm2
                 palref.Description = CStr(cell_DescCol.Value)
                 updateview_description = True
             End If
-            If Not Me.mpaletteditor Is palref Then
-                Me.mpaletteditor = palref
-                PaletteEditor.ShowPalette(Me.mpaletteditor)
+            If Not Me.shownPalette Is palref Then
+                Me.shownPalette = palref
+                PaletteEditor.ShowPalette(Me.shownPalette)
                 Exit Sub
             End If
             If updateview Then
-                PaletteEditor.lbName.Text = mpaletteditor.Name
+                PaletteEditor.lbName.Text = shownPalette.Name
             End If
             If updateview_description Then
-                PaletteEditor.ShowPalette(Me.mpaletteditor)
+                PaletteEditor.ShowPalette(Me.shownPalette)
             End If
         End If
     End Sub
@@ -130,12 +130,12 @@ Friend Class PaletteEditorForm2
             ' removed.
             palref = PaletteFromRow(row, True)
             If Not palref Is Nothing Then
-                pt.Remove(palref)
-                ' References to a deleted definition are removed from pt as well, and their rows
+                defs.Remove(palref)
+                ' References to a deleted definition are removed from defs as well, and their rows
                 ' are collected for removal.
                 For Each palref_ref In palref.AllReferences()
-                    RowsToRemove.Add(ShowPaletteAsDataGridviewRow(palref_ref))
-                    pt.Remove(palref_ref)
+                    RowsToRemove.Add(FindPaletteRow(palref_ref))
+                    defs.Remove(palref_ref)
                 Next
             End If
         Next
@@ -143,13 +143,13 @@ Friend Class PaletteEditorForm2
         For Each row In RowsToRemove
             If Not row Is Nothing Then Grid.Rows.Remove(row)
         Next
-        DescriptionLabel.Text = datagrid.FilterStatus(rowcount, filteredrowscount)
+        DescriptionLabel.Text = spreadSheet.FilterStatus(rowcount, filteredrowscount)
         ' The shown palette may have been deleted, so the side panel is cleared.
-        mpaletteditor = Nothing
+        shownPalette = Nothing
         filtermute = False
         PaletteEditor.ShowPalette(Nothing)
         If MessageBox.Show(Me, StringTable.GetString79(), My.Application.Info.ProductName, MessageBoxButtons.YesNo) = System.Windows.Forms.DialogResult.Yes Then
-            Dim l As List(Of CommandDef) = Me.pt.Purge()
+            Dim l As List(Of CommandDef) = Me.defs.Purge()
             DescriptionLabel.Text &= StringTable.GetString27() & l.Count.ToString & StringTable.GetString80()
         End If
     End Sub
@@ -158,14 +158,14 @@ Friend Class PaletteEditorForm2
     End Sub
 
     ''' <summary>
-    ''' The guard covers calls made before the first LoadPalettes creates datagrid.
+    ''' The guard covers calls made before the first LoadPalettes creates spreadSheet.
     ''' </summary>
-    Private Sub lb_filtertext()
+    Private Sub FilterStatus()
         Dim rowcount As Integer, filteredrowscount As Integer
-        If Not Me.datagrid Is Nothing Then Me.DescriptionLabel.Text = Me.datagrid.FilterStatus(rowcount, filteredrowscount)
+        If Not Me.spreadSheet Is Nothing Then Me.DescriptionLabel.Text = Me.spreadSheet.FilterStatus(rowcount, filteredrowscount)
     End Sub
     Private Sub DataGridView1_RowsAdded(ByVal sender As Object, ByVal e As DataGridViewRowsAddedEventArgs) Handles Grid.RowsAdded
-        Me.lb_filtertext()
+        Me.FilterStatus()
 
     End Sub
     ''' <summary>
@@ -186,7 +186,7 @@ Friend Class PaletteEditorForm2
     Private Sub EditAllPaletteRefsMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles EditAllPaletteRefsItem.Click
 
     End Sub
-    Private Sub EditPaletteOrRefCommandMenuItem_Click(ByVal palref As PaletteRef, ByVal list As List(Of CommandDef))
+    Private Sub EditPaletteRefCommands(ByVal palref As PaletteRef, ByVal list As List(Of CommandDef))
         Me.Hide()
         If LayoutStore.EditPaletteCommands(palref, Nothing) = System.Windows.Forms.DialogResult.OK Then
             Me.PaletteEditor.ShowPalette(palref)
@@ -194,29 +194,29 @@ Friend Class PaletteEditorForm2
         MyBase.Show()
     End Sub
     ''' <summary>
-    ''' Works only on mpaletteditor. Nothing happens when no palette is shown, and a palette with no
+    ''' Works only on shownPalette. Nothing happens when no palette is shown, and a palette with no
     ''' commands only gets a message. References are edited through LayoutStore.EditPaletteCommands
     ''' instead.
     ''' </summary>
-    Private Sub EditAllDefCommandsMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles EditSelectedCommandsItem.Click
-        If mpaletteditor Is Nothing Then Exit Sub
+    Private Sub EditSelectedCommandsMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles EditSelectedCommandsItem.Click
+        If shownPalette Is Nothing Then Exit Sub
         Dim list As New List(Of CommandDef)
-        list = mpaletteditor.AllCommands(False)
+        list = shownPalette.AllCommands(False)
         If list.Count = 0 Then
             MessageBoxX.Show(StringTable.GetString82(), False, True, False)
             Exit Sub
         End If
-        If mpaletteditor.IsPaletteDefinition = False Then
-            EditPaletteOrRefCommandMenuItem_Click(CType(mpaletteditor, PaletteRef), list)
+        If shownPalette.IsPaletteDefinition = False Then
+            EditPaletteRefCommands(CType(shownPalette, PaletteRef), list)
             Exit Sub
         End If
-        If LayoutStore.ShowCommandEditor(pt.Commands, list, False, False, Me, StringTable.GetString83() & mpaletteditor.Name) = System.Windows.Forms.DialogResult.OK Then
-            PaletteEditor.ShowPalette(mpaletteditor)
+        If LayoutStore.ShowCommandEditor(defs.Commands, list, False, False, Me, StringTable.GetString83() & shownPalette.Name) = System.Windows.Forms.DialogResult.OK Then
+            PaletteEditor.ShowPalette(shownPalette)
         End If
     End Sub
     Private Sub AddNewMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AddNewItem.Click
         LayoutStore.InsertRowAfterSelection(Me.Grid, False)
-        Me.lb_filtertext()
+        Me.FilterStatus()
     End Sub
     ''' <summary>
     ''' Copying a reference is handed to the reference command, so the result stays a reference to
@@ -228,21 +228,21 @@ Friend Class PaletteEditorForm2
         Dim palref As PaletteDef = Nothing
         Dim palrefref As PaletteRef = Nothing
         Dim rowselected As DataGridViewRow = Nothing
-        ShowSelectedPalette_Settings(palref, palrefref, rowselected)
+        GetSelectedPalette(palref, palrefref, rowselected)
         If Not palref Is Nothing Then
             If Not palrefref Is Nothing Then
                 CopyRefPaletteMenuItem_Click(Nothing, Nothing)
                 Exit Sub
             End If
             row = LayoutStore.InsertRowAfterSelection(Me.Grid, True)
-            Dim copy As New PaletteDef(palref.Name & StringTable.GetString84(), pt)
+            Dim copy As New PaletteDef(palref.Name & StringTable.GetString84(), defs)
             copy.CopyItemsFrom(palref)
             copy.Description = palref.Description
             copy.Group.SetKeys(palref.Group.Keys)
             CreateRowFrom(copy, row)
             Me.Grid.ClearSelection()
             row.Selected = True
-            Me.lb_filtertext()
+            Me.FilterStatus()
         End If
     End Sub
     ''' <summary>
@@ -251,11 +251,11 @@ Friend Class PaletteEditorForm2
     ''' are written into the palette before it is returned. palrefDefOrg is set only when the
     ''' selected palette is a reference.
     ''' </summary>
-    Private Sub ShowSelectedPalette_Settings(ByRef palref As PaletteDef, ByRef palrefDefOrg As PaletteRef, Optional ByRef PaletteRow As DataGridViewRow = Nothing)
+    Private Sub GetSelectedPalette(ByRef palref As PaletteDef, ByRef palrefDefOrg As PaletteRef, Optional ByRef PaletteRow As DataGridViewRow = Nothing)
         palref = Nothing : palrefDefOrg = Nothing : PaletteRow = Nothing
         Dim row As DataGridViewRow
         Try
-            row = Me.datagrid.SelectedRows(Nothing).Item(0)
+            row = Me.spreadSheet.SelectedRows(Nothing).Item(0)
             If (row.Index = 0) OrElse (row.IsNewRow) Then Exit Sub
 
         Catch ex As Exception
@@ -276,7 +276,7 @@ Friend Class PaletteEditorForm2
         Dim palref As PaletteDef = Nothing
         Dim palrefref As PaletteRef = Nothing
         Dim rowselected As DataGridViewRow = Nothing
-        ShowSelectedPalette_Settings(palref, palrefref, rowselected)
+        GetSelectedPalette(palref, palrefref, rowselected)
         If Not palref Is Nothing Then
             Dim palrefdef As PaletteDef
             If Not palrefref Is Nothing Then
@@ -296,7 +296,7 @@ Friend Class PaletteEditorForm2
             CreateRowFrom(reference, row)
             Me.Grid.ClearSelection()
             row.Selected = True
-            Me.lb_filtertext()
+            Me.FilterStatus()
         End If
     End Sub
     Private Sub PaletteEditor_Added_Removed() Handles PaletteEditor.Added_Removed
@@ -310,11 +310,11 @@ Friend Class PaletteEditorForm2
         Dim palref As PaletteDef = Nothing 'the PaletteDEF
         Dim palrefref As PaletteRef = Nothing
         Dim palrefrow As DataGridViewRow = Nothing
-        ShowSelectedPalette_Settings(palref, palrefref, palrefrow)
+        GetSelectedPalette(palref, palrefref, palrefrow)
         If Not palrefrow Is Nothing Then
-            Dim prevhomepal As PaletteDef = pt.HomePalette
+            Dim prevhomepal As PaletteDef = defs.HomePalette
             If Not prevhomepal Is Nothing Then
-                Dim rowhomethen As DataGridViewRow = ShowPaletteAsDataGridviewRow(prevhomepal)
+                Dim rowhomethen As DataGridViewRow = FindPaletteRow(prevhomepal)
                 If prevhomepal.IsPaletteDefinition Then
                     rowhomethen.Cells(NameColumn.Index).Style = Grid.DefaultCellStyle
                 Else
@@ -323,19 +323,19 @@ Friend Class PaletteEditorForm2
             End If
         End If
         If Not palref Is Nothing Then
-            pt.HomePalette = palref
+            defs.HomePalette = palref
             ' The home group is the palette's first group key, or 0 when it has none.
             If palref.Group.Keys.Count > 0 Then
-                pt.HomePaletteGroupKey = palref.Group.Keys(0)
+                defs.HomePaletteGroupKey = palref.Group.Keys(0)
             Else
-                pt.HomePaletteGroupKey = 0
+                defs.HomePaletteGroupKey = 0
             End If
         ElseIf Not palrefref Is Nothing Then
-            pt.HomePalette = palrefref
+            defs.HomePalette = palrefref
             If palrefref.Group.Keys.Count > 0 Then
-                pt.HomePaletteGroupKey = palrefref.Group.Keys(0)
+                defs.HomePaletteGroupKey = palrefref.Group.Keys(0)
             Else
-                pt.HomePaletteGroupKey = 0
+                defs.HomePaletteGroupKey = 0
             End If
         End If
         ' Bold with indent marks a home reference and bold alone marks a home definition, matching
@@ -388,9 +388,9 @@ Friend Class PaletteEditorForm2
     Private Function SelectedPalettes(Optional ByVal onlyDefinitions As Boolean = False) As List(Of PaletteDef)
         Dim selectedrows As List(Of DataGridViewRow)
         Dim list As New List(Of PaletteDef)
-        selectedrows = Me.datagrid.SelectedRows(Nothing)
+        selectedrows = Me.spreadSheet.SelectedRows(Nothing)
         For Each row As DataGridViewRow In selectedrows
-            If Not row Is datagrid.filterrow AndAlso Not row.IsNewRow Then
+            If Not row Is spreadSheet.filterrow AndAlso Not row.IsNewRow Then
                 Dim palref As PaletteDef = PaletteFromRow(row, False)
                 If palref.IsPaletteDefinition OrElse Not onlyDefinitions Then list.Add(palref)
 
@@ -399,7 +399,7 @@ Friend Class PaletteEditorForm2
         Return list
     End Function
 
-    Private Sub ShortcutMenu_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ImportAtcsButton.Click
+    Private Sub ImportAtcsButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ImportAtcsButton.Click
         ImportMenu.Show(ImportAtcsButton, New Point(0, ImportAtcsButton.Height + 2))
 
     End Sub
@@ -435,12 +435,12 @@ Friend Class PaletteEditorForm2
         Catch ex As Exception
             MessageBoxX.Show(StringTable.GetString81() & ex.Message, False, True, False)
         End Try
-        ' The summary and the reload run even when parsing failed, so the grid shows whatever pt
+        ' The summary and the reload run even when parsing failed, so the grid shows whatever defs
         ' now holds.
         Dim summaryLog As LogText = MessageBoxX.mLogTexts.Add(StringTable.GetString92(), StringTable.GetString26(), True)
-        pt.CreateSummary(commands, summaryLog)
-        mpaletteditor = Nothing
-        LoadPalettes(pt, Nothing, True, True)
+        defs.CreateSummary(commands, summaryLog)
+        shownPalette = Nothing
+        LoadPalettes(defs, Nothing, True, True)
         Log()
         MessageBoxX.Release(StringTable.GetString91())
     End Sub
@@ -479,11 +479,11 @@ Friend Class PaletteEditorForm2
         Dim msg As String = argfile.FileName
 
         Try
-            Me.Text = StringTable.GetString99() & pt.DataPath
-            pt.Open(msg)
+            Me.Text = StringTable.GetString99() & defs.DataPath
+            defs.Open(msg)
             ' After a data file is opened, all palettes are imported before the grid is rebuilt.
-            pt.Import_Palettes_All()
-            LoadPalettes(pt, Nothing, True, True)
+            defs.Import_Palettes_All()
+            LoadPalettes(defs, Nothing, True, True)
         Catch ex As Exception
             MessageBoxX.Show(StringTable.GetString100() & ex.Message, False, True, False)
         End Try
@@ -499,8 +499,8 @@ Friend Class PaletteEditorForm2
         If argfile.ShowDialog <> DialogResult.OK Then Exit Sub
         Dim msg As String = argfile.FileName
         Try
-            pt.Save(msg)
-            Me.Text = StringTable.GetString99() & pt.DataPath
+            defs.Save(msg)
+            Me.Text = StringTable.GetString99() & defs.DataPath
         Catch ex As Exception
             MessageBoxX.Show(StringTable.GetString100() & ex.Message, False, True, False)
         End Try
@@ -518,10 +518,10 @@ Friend Class PaletteEditorForm2
     End Sub
     Private Sub ReloadDatamsi_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ReloadDataItem.Click
         Try
-            Me.Text = StringTable.GetString99() & pt.DataPath
-            pt.Reload()
-            pt.Import_Palettes_All()
-            LoadPalettes(pt, Nothing, True, True)
+            Me.Text = StringTable.GetString99() & defs.DataPath
+            defs.Reload()
+            defs.Import_Palettes_All()
+            LoadPalettes(defs, Nothing, True, True)
         Catch ex As Exception
             MessageBoxX.Show(StringTable.GetString100() & ex.Message, False, True, False)
         End Try
@@ -582,8 +582,8 @@ Friend Class PaletteEditorForm2
     ''' the data is reloaded.
     ''' </summary>
     Public Sub LoadPalettes(ByVal palettes As PaletteDefs, ByVal list As List(Of PaletteDef), ByVal allowAdd As Boolean, ByVal allowDelete As Boolean, Optional ByVal extraOption As Boolean = False, Optional ByVal onlyDefinitions As Boolean = False)
-        pt = palettes
-        Me.Text = StringTable.GetString99() & pt.DataPath
+        defs = palettes
+        Me.Text = StringTable.GetString99() & defs.DataPath
         UpdateInfoLink()
         TroubleShooterButton.Enabled = True
         ' Three styles are cloned from the grid default. References get a 20-pixel left indent and
@@ -608,15 +608,15 @@ Friend Class PaletteEditorForm2
         End If
         ImportAtcsButton.Enabled = True
         listdata = list
-        If datagrid Is Nothing Then
-            datagrid = New datagridSpreadsheet(Grid)
-            datagrid.DoubleBuffered(True)
-            datagrid.AddContextMenu()
-            datagrid.EnableRowNumbers()
-            AddHandler datagrid.Filtered, Sub(sender As Object, e As EventArgs) lb_filtertext()
-            AddHandler datagrid.Modified, AddressOf DataGridView1_CellEndEdit
+        If spreadSheet Is Nothing Then
+            spreadSheet = New datagridSpreadsheet(Grid)
+            spreadSheet.DoubleBuffered(True)
+            spreadSheet.AddContextMenu()
+            spreadSheet.EnableRowNumbers()
+            AddHandler spreadSheet.Filtered, Sub(sender As Object, e As EventArgs) FilterStatus()
+            AddHandler spreadSheet.Modified, AddressOf DataGridView1_CellEndEdit
         End If
-        CountColumn.DefaultCellStyle = datagrid.cellstyleLocked
+        CountColumn.DefaultCellStyle = spreadSheet.cellstyleLocked
         ' filtermute keeps the selection and edit handlers from acting on rows while FillGrid
         ' writes them.
         filtermute = True
@@ -624,9 +624,9 @@ Friend Class PaletteEditorForm2
             .SuspendLayout()
             .AllowUserToAddRows = allowAdd
             .AllowUserToDeleteRows = allowDelete
-            If cb Is Nothing Then
-                cb = New clsNameValues_Col(datagrid, GroupColumn, pt.PaletteGroups, StringTable.GetString189(), True)
-                AddHandler cb.CellBeginEdit, AddressOf GroupColumn_CellBeginEdit
+            If groupColumnHelper Is Nothing Then
+                groupColumnHelper = New clsNameValues_Col(spreadSheet, GroupColumn, defs.PaletteGroups, StringTable.GetString189(), True)
+                AddHandler groupColumnHelper.CellBeginEdit, AddressOf GroupColumn_CellBeginEdit
             End If
             FillGrid()
             .DefaultCellStyle.WrapMode = DataGridViewTriState.True
@@ -634,9 +634,9 @@ Friend Class PaletteEditorForm2
             .ResumeLayout()
         End With
         filtermute = False
-        datagrid.SetFilter(True)
+        spreadSheet.SetFilter(True)
         ViewPaletteChange(CType(My.Settings.ViewMode, ucPaletteControl.ViewMode))
-        mpaletteditor = Nothing
+        shownPalette = Nothing
         PaletteEditor.ShowPalette(Nothing)
         ' Row 1 is the first row that can hold a palette, because row 0 is skipped everywhere
         ' else. An empty grid makes the lookup throw, and nothing is selected.
@@ -656,8 +656,8 @@ Friend Class PaletteEditorForm2
     Private Sub FillGrid()
         LayoutStore.RestoreColumnWidths(Grid)
         Grid.Rows.Clear()
-        DefinitionColumn.DefaultCellStyle = datagrid.cellstyleLocked
-        IdColumn.DefaultCellStyle = datagrid.cellstyleLocked
+        DefinitionColumn.DefaultCellStyle = spreadSheet.cellstyleLocked
+        IdColumn.DefaultCellStyle = spreadSheet.cellstyleLocked
         MessageBoxX.Lock(False)
         MessageBoxX.StartProgressionBarX(Nothing, StringTable.GetString190(), listdata.Count, 100, 0, Me)
         Dim added As New List(Of PaletteDef)
@@ -696,7 +696,7 @@ Friend Class PaletteEditorForm2
             Next
             added.Clear()
         Next
-        lb_filtertext()
+        FilterStatus()
     End Sub
     ''' <summary>
     ''' A negative index appends a row, and so does an index past the end. Errors while filling the
@@ -729,12 +729,12 @@ Friend Class PaletteEditorForm2
         Dim reference As PaletteRef = TryCast(palette, PaletteRef)
         If reference IsNot Nothing Then
             row.Cells(DefinitionColumn.Index).Value = reference.PaletteDefOrg.Name
-            If pt.HomePalette Is reference Then
+            If defs.HomePalette Is reference Then
                 row.Cells(NameColumn.Index).Style = cellstyleBold
             Else
                 row.Cells(NameColumn.Index).Style = cellstyleNormal
             End If
-        ElseIf pt.HomePalette Is palette Then
+        ElseIf defs.HomePalette Is palette Then
             row.Cells(NameColumn.Index).Style = cellstyleHomePalette
         End If
     End Sub
@@ -742,7 +742,7 @@ Friend Class PaletteEditorForm2
     ''' Finds the shown row by the key in the ID column and returns Nothing when the palette has no
     ''' row.
     ''' </summary>
-    Private Function ShowPaletteAsDataGridviewRow(ByVal palette As PaletteDef) As DataGridViewRow
+    Private Function FindPaletteRow(ByVal palette As PaletteDef) As DataGridViewRow
         For Each row As DataGridViewRow In Grid.Rows
             Dim key As String = CStr(row.Cells(IdColumn.Index).Value)
             If palette.Key = key Then
@@ -754,8 +754,8 @@ Friend Class PaletteEditorForm2
     ''' <summary>
     ''' Row 0 and the new-row placeholder never map to a palette. A row whose ID cell equals
     ''' StringTable.GetString26() has no palette yet. When not deleting, a new PaletteDef is created
-    ''' in pt and its key is written back to the ID cell, so reading a row can add a palette. Any
-    ''' other key is looked up in pt, and an unknown key gives Nothing.
+    ''' in defs and its key is written back to the ID cell, so reading a row can add a palette. Any
+    ''' other key is looked up in defs, and an unknown key gives Nothing.
     ''' </summary>
     Private Function PaletteFromRow(ByVal row As DataGridViewRow, Optional ByVal deleting As Boolean = False) As PaletteDef
         Dim palette As PaletteDef
@@ -767,14 +767,14 @@ Friend Class PaletteEditorForm2
                 If deleting Then
                     palette = Nothing
                 Else
-                    Dim created As New PaletteDef(StringTable.GetString191(), pt)
+                    Dim created As New PaletteDef(StringTable.GetString191(), defs)
                     row.Cells(IdColumn.Index).Value = created.Key
                     UpdatePaletteFromRow(created, row)
                     palette = created
                 End If
             Else
                 Try
-                    palette = pt(key)
+                    palette = defs(key)
                 Catch ex As Exception
                     palette = Nothing
                 End Try
@@ -791,7 +791,7 @@ Friend Class PaletteEditorForm2
         StoreRows()
         Close()
         MessageBoxX.StartProgressionBarX(StringTable.GetString192(), StringTable.GetString26(), 100, -1, -1, Nothing)
-        pt.Save(Nothing)
+        defs.Save(Nothing)
     End Sub
     ''' <summary>
     ''' Rebuilds listdata in grid order from every row except row 0 and the new row. A row with no
@@ -812,10 +812,10 @@ Friend Class PaletteEditorForm2
                 palette = Nothing
                 Try
                     If cell.Value Is Nothing Then
-                        palette = New PaletteDef(StringTable.GetString26(), pt)
+                        palette = New PaletteDef(StringTable.GetString26(), defs)
                     Else
                         key = CStr(cell.Value)
-                        palette = pt(key)
+                        palette = defs(key)
                     End If
                 Catch ex As Exception
                     Dim message As String = StringTable.GetString193()
@@ -872,7 +872,7 @@ Friend Class PaletteEditorForm2
     Private Sub RefreshRows(Optional ByVal target As PaletteDef = Nothing)
         Dim palette As PaletteDef
         For Each row As DataGridViewRow In Grid.Rows
-            If Not row Is datagrid.filterrow AndAlso Not row.IsNewRow Then
+            If Not row Is spreadSheet.filterrow AndAlso Not row.IsNewRow Then
                 palette = PaletteFromRow(row, False)
                 If target Is Nothing OrElse target Is palette Then
                     row.Cells(GroupColumn.Index).Value = palette.Group.Value
@@ -895,21 +895,21 @@ Friend Class PaletteEditorForm2
 
     End Sub
     ''' <summary>
-    ''' Cancel restores the previous version of pt after the form closes, dropping the edits made in
+    ''' Cancel restores the previous version of defs after the form closes, dropping the edits made in
     ''' this window.
     ''' </summary>
     Private Sub Close_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CancelButton.Click
         DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Close()
         MessageBoxX.StartProgressionBarX(StringTable.GetString194(), StringTable.GetString26(), 100, -1, -1, Nothing)
-        pt.RestorePreviousVersion()
+        defs.RestorePreviousVersion()
 
     End Sub
     ''' <summary>
     ''' The number of purged commands is appended to the label text.
     ''' </summary>
     Private Sub tsmiPurge_Click(ByVal sender As Object, ByVal e As EventArgs) Handles PurgeItem.Click
-        Dim l As List(Of CommandDef) = Me.pt.Purge()
+        Dim l As List(Of CommandDef) = Me.defs.Purge()
         DescriptionLabel.Text &= StringTable.GetString27() & l.Count.ToString & StringTable.GetString80()
     End Sub
     Private Sub DataGridView1_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles Grid.MouseEnter
@@ -919,9 +919,8 @@ Friend Class PaletteEditorForm2
         End If
     End Sub
     Private Sub EditPaletteGroupsMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles EditPaletteGroupsItem.Click
-        Dim pd As PaletteDefs = pt
         Dim palref As PaletteDef = Nothing, categtag As CategoriesTag = Nothing
-        If md_Commands_2.SelectJumpToPalette(pd, palref, categtag, Me, StringTable.GetString157(), False) Then
+        If md_Commands_2.SelectJumpToPalette(defs, palref, categtag, Me, StringTable.GetString157(), False) Then
             Me.RefreshRows(Nothing)
         End If
     End Sub
@@ -945,9 +944,9 @@ Friend Class PaletteEditorForm2
     ''' the row current as well as selected.
     ''' </summary>
     Private Sub ShowTestLab()
-        Dim palref As PaletteDef = pt.CreateTestLab()
+        Dim palref As PaletteDef = defs.CreateTestLab()
         If Not palref Is Nothing Then
-            Dim r As DataGridViewRow = ShowPaletteAsDataGridviewRow(palref)
+            Dim r As DataGridViewRow = FindPaletteRow(palref)
             If r Is Nothing Then r = CreateNewRow(palref)
             Grid.ClearSelection()
             Grid.CurrentCell = r.Cells(0)
@@ -957,18 +956,18 @@ Friend Class PaletteEditorForm2
     End Sub
 
     ''' <summary>
-    ''' The three fixes run on pt in this order before the log is shown.
+    ''' The three fixes run on defs in this order before the log is shown.
     ''' </summary>
-    Private Sub ConverMacros_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ConvertMacrosItem.Click
-        pt.FixTPNavigateMacro()
-        pt.FixIcon()
-        pt.FixMacro()
+    Private Sub ConvertMacros_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ConvertMacrosItem.Click
+        defs.FixTPNavigateMacro()
+        defs.FixIcon()
+        defs.FixMacro()
         MessageBoxX.Clear()
         ShowTestLab()
         LogItem.PerformClick()
     End Sub
     Private Sub tsmiLog_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LogItem.Click
-        pt.FixLogsShow()
+        defs.FixLogsShow()
     End Sub
 
 
