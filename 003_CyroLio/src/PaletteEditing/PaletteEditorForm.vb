@@ -9,7 +9,7 @@ Friend Class PaletteEditorForm
 #Region " Properties "
 
     Private spreadSheet As Toolbox.datagridSpreadsheet
-    Private mForcDisallowDeleteRows As Boolean
+    Private mDisallowDeleteRows As Boolean
     Private alternate As Boolean = False
 
     ' Command lists shown in the datagridView control.
@@ -23,11 +23,11 @@ Friend Class PaletteEditorForm
 
     Private toolPaletteCmdRefsList As CommandRefList
 
-    Private mForcAllowAddRows As Boolean
+    Private mAllowInsertRows As Boolean
 
     Private nestedCmdsCollection As New List(Of clsNameValues_Col)
-    Private clMenuNameCol As DataGridViewColumn
-    Private btnInsertBrowse As DataGridViewButtonColumn
+    Private categoryCol As DataGridViewColumn
+    Private iconColumn As DataGridViewButtonColumn
 
     Private layerFilterstring As String = EmptyString
 
@@ -67,8 +67,8 @@ Friend Class PaletteEditorForm
 
         ' The Lock/Unlock button appears only when inserting rows is allowed. The same flag
         ' changes how locked cells are saved.
-        mForcAllowAddRows = xAllowInsertRows
-        LockUnlockButton.Visible = mForcAllowAddRows
+        mAllowInsertRows = xAllowInsertRows
+        LockUnlockButton.Visible = mAllowInsertRows
 
         ' The locked-columns view forces both add and delete off, whatever the caller passed.
         If xToolPaletteCmdRefsListLockColumns Then
@@ -251,16 +251,16 @@ Friend Class PaletteEditorForm
 
         Dim tCol As DataGridViewColumn
         If t0 = CommandRef.CmdDefPropName.Icon Then
-            ' Only the last Icon column is kept in btnInsertBrowse.
+            ' Only the last Icon column is kept in iconColumn.
             ' HookSpreadSheetEvents styles it, so at least one such column must exist before that
             ' call.
-            btnInsertBrowse = New DataGridViewButtonColumn
-            tCol = btnInsertBrowse
+            iconColumn = New DataGridViewButtonColumn
+            tCol = iconColumn
         Else
             tCol = New DataGridViewColumn(New DataGridViewTextBoxCell)
 
             If t0 = CommandRef.CmdDefPropName.Category Then
-                clMenuNameCol = tCol
+                categoryCol = tCol
             End If
 
         End If
@@ -302,11 +302,11 @@ Friend Class PaletteEditorForm
                                                  FilterStatus()
                                              End Sub
             IdColumn.DefaultCellStyle = spreadSheet.cellstyleLocked
-            btnInsertBrowse.DefaultCellStyle = spreadSheet.cellstyleFilter
+            iconColumn.DefaultCellStyle = spreadSheet.cellstyleFilter
 
-            If clMenuNameCol IsNot Nothing Then
+            If categoryCol IsNot Nothing Then
                 Dim clMenuCol = New clsNameValues_Col(spreadSheet,
-                                                      clMenuNameCol,
+                                                      categoryCol,
                                                       PaletteDefs.Main.CommandCategories,
                                                       Nothing,
                                                       False)
@@ -568,7 +568,7 @@ Friend Class PaletteEditorForm
         MessageBoxX.Release("Done.")
     End Sub
 
-    Private Function GetCommandRefFromRow(ByVal tR As DataGridViewRow) As CommandRefList
+    Private Function GetCommandRefListFromRow(ByVal tR As DataGridViewRow) As CommandRefList
         If tR Is spreadSheet.filterrow OrElse tR.IsNewRow Then
             Return Nothing
         End If
@@ -612,7 +612,7 @@ Friend Class PaletteEditorForm
 
                     Dim cmdRefList As CommandRefList = Nothing
 
-                    cmdRefList = GetCommandRefFromRow(tR)
+                    cmdRefList = GetCommandRefListFromRow(tR)
                     newCmds.Add(cmdRefList)
                     UpdateCommandRefFromRow(cmdRefList, tR)
 
@@ -690,7 +690,7 @@ Friend Class PaletteEditorForm
 
                     ' In insert-rows mode a locked cell carries no value of its own. The property
                     ' is stored as Nothing, or as icon index -1 below.
-                    If mForcAllowAddRows AndAlso t3.ReadOnly Then
+                    If mAllowInsertRows AndAlso t3.ReadOnly Then
                         tRefCellValue = Nothing
                     End If
 
@@ -725,7 +725,7 @@ Friend Class PaletteEditorForm
                                 tRefCellValue1 = CInt(t3.Value)
                             Catch
                             End Try
-                            If mForcAllowAddRows AndAlso t3.ReadOnly Then
+                            If mAllowInsertRows AndAlso t3.ReadOnly Then
                                 tRefCellValue1 = -1
                             End If
                             tCmdRef.IconIndex = tRefCellValue1
@@ -863,7 +863,7 @@ Friend Class PaletteEditorForm
             If Not t2.OwningRow.IsNewRow Then
                 If Not t3.Value Is Nothing Then
                     Dim iconIndex As Integer
-                    Dim aImageCirckleArrow As Image
+                    Dim iconImage As Image
                     Try
                         If t3.Value = EmptyString Then
                             Exit Sub
@@ -880,13 +880,13 @@ Friend Class PaletteEditorForm
 
                     If iconIndex >= 0 Then
                         Try
-                            aImageCirckleArrow = CommandButtonIcons.GetIcon24(iconIndex)
+                            iconImage = CommandButtonIcons.GetIcon24(iconIndex)
 
                             e.Paint(e.CellBounds, DataGridViewPaintParts.All)
 
-                            e.Graphics.DrawImage(aImageCirckleArrow,
+                            e.Graphics.DrawImage(iconImage,
                                                  e.CellBounds.Left + 3,
-                                                 CInt(e.CellBounds.Top + (e.CellBounds.Height - aImageCirckleArrow.Height) / 2))
+                                                 CInt(e.CellBounds.Top + (e.CellBounds.Height - iconImage.Height) / 2))
 
                             e.Handled = True
                         Catch
@@ -1097,7 +1097,7 @@ Friend Class PaletteEditorForm
             Exit Sub
         End If
 
-        If mForcAllowAddRows Then
+        If mAllowInsertRows Then
             AddUpdateRows_UI()
             Exit Sub
         End If
@@ -1140,7 +1140,7 @@ Friend Class PaletteEditorForm
         'Lock or unlock the selected cells.
         Dim t1 As CommandRef.CmdDefPropName
 
-        If mForcAllowAddRows Then
+        If mAllowInsertRows Then
             For Each tCel As DataGridViewCell In DataGrid.SelectedCells
                 Dim commandDef As CommandDef = Nothing
                 Dim tCol As DataGridViewColumn = DataGrid.Columns(tCel.ColumnIndex)
@@ -1160,7 +1160,7 @@ Friend Class PaletteEditorForm
                             tCel.Style = spreadSheet.cellstyleLocked
                         End If
 
-                        Dim tRefList As CommandRefList = GetCommandRefFromRow(tRw)
+                        Dim tRefList As CommandRefList = GetCommandRefListFromRow(tRw)
                         If tRefList IsNot Nothing Then
                             Dim tCmdRef As CommandRef = tRefList.mRefs.Item(0)
                             commandDef = tCmdRef.CommandDefOrg
@@ -1191,7 +1191,7 @@ Friend Class PaletteEditorForm
         For Each tR As DataGridViewRow In DataGrid.Rows
             If tR IsNot spreadSheet.filterrow Then
                 If Not tR.IsNewRow Then
-                    Dim tCmdRef As CommandRef = GetCommandRefFromRow(tR).mRefs.Item(0)
+                    Dim tCmdRef As CommandRef = GetCommandRefListFromRow(tR).mRefs.Item(0)
                     tCmdDef = tCmdRef.CommandDefOrg
                     If missingCommandDefs.Contains(tCmdDef) Then
                         deleteRows.Add(tR)
@@ -1207,7 +1207,7 @@ Friend Class PaletteEditorForm
     End Sub
 
     Private Sub GetCategoryColumns(ByRef categoryColumn As DataGridViewColumn,
-                                   ByRef jumbToPaletteColumn As DataGridViewColumn)
+                                   ByRef jumpToPaletteColumn As DataGridViewColumn)
         Dim t1 As CommandRef.CmdDefPropName
 
         For Each col As DataGridViewColumn In DataGrid.Columns
@@ -1218,7 +1218,7 @@ Friend Class PaletteEditorForm
                 categoryColumn = col
 
             ElseIf t1 = CommandRef.CmdDefPropName.JumpToPalette Then
-                jumbToPaletteColumn = col
+                jumpToPaletteColumn = col
             End If
         Next col
     End Sub
@@ -1271,7 +1271,7 @@ Friend Class PaletteEditorForm
     Private Function GetCommandRef(ByVal tCurRow As DataGridViewRow, Optional ByVal xUpdate As Boolean = True) As CommandRef
         If toolPaletteCmdRefsList Is Nothing Then
             Dim tCmdsRef As CommandRefList = Nothing
-            tCmdsRef = GetCommandRefFromRow(tCurRow)
+            tCmdsRef = GetCommandRefListFromRow(tCurRow)
             If xUpdate Then UpdateCommandRefFromRow(tCmdsRef, tCurRow)
             Return tCmdsRef.mRefs.Item(0)
         End If
