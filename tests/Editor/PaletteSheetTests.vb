@@ -3,7 +3,7 @@ Imports CyroLio
 Imports CyroLio.ElvatiaToolPalette
 
 ''' <summary>
-''' The palette sheet (PaletteEditorForm2) as the editor command opens it behind the licence check
+''' The palette sheet (PaletteManagerForm) as the editor command opens it behind the licence check
 ''' (LayoutStore.ShowPaletteManager), in the host with a drawing and a data file of the test's own,
 ''' driven through its buttons, menu items and cells.
 ''' </summary>

@@ -215,7 +215,7 @@ Friend Class LayoutStore
     ''' </summary>
     Public Shared Sub ShowPaletteManager(ByVal defs As PaletteDefs, Optional ByVal palettes As List(Of PaletteDef) = Nothing, Optional ByVal limited As Boolean = False)
         MessageBoxX.Lock(False)
-        Dim manager As PaletteEditorForm2 = PaletteEditorForm2.GetInstance
+        Dim manager As PaletteManagerForm = PaletteManagerForm.GetInstance
         defs.Import_Palettes_All()
         MessageBoxX.Clear()
         MessageBoxX.Lock(False)

@@ -1,7 +1,7 @@
 Imports Strings
 Namespace PaletteEditing
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class PaletteEditorForm2
+Partial Class PaletteManagerForm
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.

@@ -3,16 +3,16 @@ Imports CyroLio.ElvatiaToolPalette
 Imports Strings
 Imports Toolbox
 Namespace PaletteEditing
-Friend Class PaletteEditorForm2
+Friend Class PaletteManagerForm
     ''' <summary>
     ''' Only one editor exists at a time. A visible instance is returned as is; a hidden one is
     ''' closed and replaced, so a hidden form's state is never reused.
     ''' </summary>
-    Private Shared mInstance As PaletteEditorForm2
-    Public Shared Function GetInstance() As PaletteEditorForm2
+    Private Shared mInstance As PaletteManagerForm
+    Public Shared Function GetInstance() As PaletteManagerForm
         If mInstance Is Nothing OrElse mInstance.Visible = False Then
             If Not mInstance Is Nothing Then mInstance.Close()
-            mInstance = New PaletteEditorForm2
+            mInstance = New PaletteManagerForm
         End If
         Return mInstance
     End Function
@@ -530,7 +530,7 @@ Friend Class PaletteEditorForm2
     ''' <summary>
     ''' The other buttons start disabled and are enabled by LoadPalettes once data is loaded.
     ''' </summary>
-    Private Sub PaletteEditorForm2_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
+    Private Sub PaletteManagerForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         SignOutButton.Enabled = True
         AddButton.Image = Icons.GetIcon(Icons.IconName.Add)
         DeleteButton.Image = Icons.GetIcon(Icons.IconName.Delete)
@@ -565,13 +565,13 @@ Friend Class PaletteEditorForm2
     ''' Only a positive stored width is applied. The width is saved under the same key when the form
     ''' closes.
     ''' </summary>
-    Private Sub PaletteEditorForm2_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
+    Private Sub PaletteManagerForm_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
         Dim savedWidth As Integer = LayoutStore.GetValue(Me.Name & StringTable.GetString188())
         If savedWidth > 0 Then
             SidePanel.Width = savedWidth
         End If
     End Sub
-    Private Sub PaletteEditorForm2_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub PaletteManagerForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         LayoutStore.SetValue(Me.Name & StringTable.GetString188(), SidePanel.Width)
         LayoutStore.SaveColumnWidths(Grid)
         Main1.Save()
