@@ -39,9 +39,9 @@ Friend Class LayoutStore
     End Sub
     Public Shared Sub RestoreColumnWidths(ByVal grid As DataGridView)
         For Each column As DataGridViewColumn In grid.Columns
-            Dim key As Object = GetColumnKey(column)
-            If Values().ContainsKey(CStr(key)) Then
-                column.Width = Values()(CStr(key))
+            Dim key As String = GetColumnKey(column)
+            If Values().ContainsKey(key) Then
+                column.Width = Values()(key)
             End If
         Next
     End Sub
@@ -50,7 +50,7 @@ Friend Class LayoutStore
     ''' at index 0 or none at all keeps the whole text. Columns whose headers share that part share
     ''' one stored width.
     ''' </summary>
-    Private Shared Function GetColumnKey(ByVal column As DataGridViewColumn) As Object
+    Private Shared Function GetColumnKey(ByVal column As DataGridViewColumn) As String
         Dim text As String = column.HeaderText
         Dim pos As Integer = text.IndexOf(StringTable.GetString29)
         If pos > 0 Then
@@ -60,8 +60,8 @@ Friend Class LayoutStore
     End Function
     Public Shared Sub SaveColumnWidths(ByVal grid As DataGridView)
         For Each column As DataGridViewColumn In grid.Columns
-            Dim key As Object = GetColumnKey(column)
-            Values()(CStr(key)) = column.Width
+            Dim key As String = GetColumnKey(column)
+            Values()(key) = column.Width
         Next
     End Sub
     Private Shared Function BuildRefLists(ByVal defs As CommandDefs, Optional ByVal commands As List(Of CommandDef) = Nothing) As List(Of CommandRefList)

@@ -175,7 +175,6 @@ Friend Class PaletteEditorForm
     Private Sub SetSpreadsheetColumnNamesFromCommandDefs()
 
         IdColumn.Visible = False
-        IdColumn.Visible = False
 
         Dim tValues As List(Of KeyValuePair(Of CommandRef.CmdDefPropName, String))
         tValues = CommandRef.CmdDefPropNames()
@@ -469,8 +468,7 @@ Friend Class PaletteEditorForm
                            ByVal xCommandRef As CommandRef,
                            ByVal xCmdDefProp As CommandRef.CmdDefPropName)
 
-        Dim t1 As CommandRef.CmdDefPropName = xCmdDefProp
-        Select Case t1
+        Select Case xCmdDefProp
             Case CommandRef.CmdDefPropName.Name
                 tCel.Value = xCommandRef.Name
             Case CommandRef.CmdDefPropName.Description
@@ -1071,8 +1069,7 @@ Friend Class PaletteEditorForm
     End Sub
 
     Private Sub DataGrid_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles DataGrid.CellEndEdit
-        Dim t2 As DataGridViewRow = DataGrid.Rows(e.RowIndex)
-        AutoFitRow(t2)
+        AutoFitRow(DataGrid.Rows(e.RowIndex))
 
     End Sub
 

@@ -455,9 +455,8 @@ Friend Class PaletteManagerForm
         If argfile.ShowDialog <> DialogResult.OK Then Exit Sub
         MessageBoxX.Lock(True)
         MessageBoxX.StartProgressionBarX(StringTable.GetString95(), Nothing, 0, -1, -1, Me)
-        Dim msg As String = argfile.FileName
         Try
-            PaletteDefs.Main.ParseArg(msg)
+            PaletteDefs.Main.ParseArg(argfile.FileName)
             ' Existing rows are refreshed here; no new rows are added for the palettes in the
             ' file.
             RefreshRows(Nothing)
@@ -476,11 +475,10 @@ Friend Class PaletteManagerForm
             .Filter = StringTable.GetString98()
         End With
         If argfile.ShowDialog <> DialogResult.OK Then Exit Sub
-        Dim msg As String = argfile.FileName
 
         Try
             Me.Text = StringTable.GetString99() & defs.DataPath
-            defs.Open(msg)
+            defs.Open(argfile.FileName)
             ' After a data file is opened, all palettes are imported before the grid is rebuilt.
             defs.Import_Palettes_All()
             LoadPalettes(defs, Nothing, True, True)
@@ -497,9 +495,8 @@ Friend Class PaletteManagerForm
             .RestoreDirectory = False
         End With
         If argfile.ShowDialog <> DialogResult.OK Then Exit Sub
-        Dim msg As String = argfile.FileName
         Try
-            defs.Save(msg)
+            defs.Save(argfile.FileName)
             Me.Text = StringTable.GetString99() & defs.DataPath
         Catch ex As Exception
             MessageBoxX.Show(StringTable.GetString100() & ex.Message, False, True, False)
