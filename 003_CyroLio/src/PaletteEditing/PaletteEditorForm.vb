@@ -189,22 +189,22 @@ Friend Class PaletteEditorForm
 
 
             For Each kvp As KeyValuePair(Of CommandRef.CmdDefPropName, String) In tValues
-                Dim t1 = kvp.Key
-                Dim t1s = kvp.Value
+                Dim prop = kvp.Key
+                Dim propName = kvp.Value
 
                 ' Despite its name, showProperty = True means the column is left out. In the
                 ' full-row-select view, every property from ToolTipText upward except
                 ' Icon is hidden.
                 Dim showProperty As Boolean = False
                 If DataGrid.SelectionMode = DataGridViewSelectionMode.FullRowSelect Then
-                    If Not t1 = CommandRef.CmdDefPropName.Icon Then
-                        showProperty = t1 >= CommandRef.CmdDefPropName.ToolTipText
+                    If Not prop = CommandRef.CmdDefPropName.Icon Then
+                        showProperty = prop >= CommandRef.CmdDefPropName.ToolTipText
                     End If
                 End If
 
                 If showProperty = False Then
-                    NewCommandDefColumn(t1, Nothing, t1s)
-                    If t1 = CommandRef.CmdDefPropName.Name Then
+                    NewCommandDefColumn(prop, Nothing, propName)
+                    If prop = CommandRef.CmdDefPropName.Name Then
                         DataGrid.Columns(DataGrid.ColumnCount - 1).Frozen = True
                     End If
 
@@ -218,14 +218,14 @@ Friend Class PaletteEditorForm
                 Dim tPropLocked = toolCmdRef.Lock
 
                 For Each kvp As KeyValuePair(Of CommandRef.CmdDefPropName, String) In tValues
-                    Dim t0 As Integer = kvp.Key
-                    Dim t1s = kvp.Value
+                    Dim prop As Integer = kvp.Key
+                    Dim propName = kvp.Value
 
                     ' Lock is a bit mask of CmdDefPropName values. A property whose bit is set in
                     ' the tool palette ref gets no column here, so later column positions shift by
                     ' the number of locked properties.
-                    If Not (tPropLocked And t0) Then
-                        NewCommandDefColumn(t0, toolCmdRef.CommandDefOrg, t1s)
+                    If Not (tPropLocked And prop) Then
+                        NewCommandDefColumn(prop, toolCmdRef.CommandDefOrg, propName)
                     End If
                 Next
             Next
@@ -237,19 +237,19 @@ Friend Class PaletteEditorForm
 
     End Sub
 
-    Private Sub NewCommandDefColumn(ByVal t0 As CommandRef.CmdDefPropName,
+    Private Sub NewCommandDefColumn(ByVal prop As CommandRef.CmdDefPropName,
                                     ByVal cmdDef As CommandDef,
-                                   ByVal t1s As String)
+                                   ByVal propName As String)
 
         Dim aColumnHeaderText As String
         If cmdDef IsNot Nothing Then
-            aColumnHeaderText = cmdDef.Name & Str0 & t1s
+            aColumnHeaderText = cmdDef.Name & Str0 & propName
         Else
-            aColumnHeaderText = t1s
+            aColumnHeaderText = propName
         End If
 
         Dim tCol As DataGridViewColumn
-        If t0 = CommandRef.CmdDefPropName.Icon Then
+        If prop = CommandRef.CmdDefPropName.Icon Then
             ' Only the last Icon column is kept in iconColumn.
             ' HookSpreadSheetEvents styles it, so at least one such column must exist before that
             ' call.
@@ -258,7 +258,7 @@ Friend Class PaletteEditorForm
         Else
             tCol = New DataGridViewColumn(New DataGridViewTextBoxCell)
 
-            If t0 = CommandRef.CmdDefPropName.Category Then
+            If prop = CommandRef.CmdDefPropName.Category Then
                 categoryCol = tCol
             End If
 
@@ -286,9 +286,9 @@ Friend Class PaletteEditorForm
                 ' Tag format is the integer property value, optionally followed by STR3 and the
                 ' command def key. GetColumnProps parses this format, so both must change
                 ' together.
-                tCol.Tag = CInt(t0).ToString
+                tCol.Tag = CInt(prop).ToString
             Else
-                tCol.Tag = CInt(t0).ToString & STR3 & cmdDef.Key
+                tCol.Tag = CInt(prop).ToString & STR3 & cmdDef.Key
             End If
 
         End With
