@@ -9,7 +9,7 @@ Friend Class PaletteEditorForm
 #Region " Properties "
 
     Private spreadSheet As Toolbox.datagridSpreadsheet
-    Private mForcDisallowDeleteRows As Boolean
+    Private mDisallowDeleteRows As Boolean
     Private alternate As Boolean = False
 
     ' Command lists shown in the datagridView control.
@@ -23,11 +23,11 @@ Friend Class PaletteEditorForm
 
     Private toolPaletteCmdRefsList As CommandRefList
 
-    Private mForcAllowAddRows As Boolean
+    Private mAllowInsertRows As Boolean
 
     Private nestedCmdsCollection As New List(Of clsNameValues_Col)
-    Private clMenuNameCol As DataGridViewColumn
-    Private btnInsertBrowse As DataGridViewButtonColumn
+    Private categoryCol As DataGridViewColumn
+    Private iconColumn As DataGridViewButtonColumn
 
     Private layerFilterstring As String = EmptyString
 
@@ -67,8 +67,8 @@ Friend Class PaletteEditorForm
 
         ' The Lock/Unlock button appears only when inserting rows is allowed. The same flag
         ' changes how locked cells are saved.
-        mForcAllowAddRows = xAllowInsertRows
-        LockUnlockButton.Visible = mForcAllowAddRows
+        mAllowInsertRows = xAllowInsertRows
+        LockUnlockButton.Visible = mAllowInsertRows
 
         ' The locked-columns view forces both add and delete off, whatever the caller passed.
         If xToolPaletteCmdRefsListLockColumns Then
@@ -175,7 +175,6 @@ Friend Class PaletteEditorForm
     Private Sub SetSpreadsheetColumnNamesFromCommandDefs()
 
         IdColumn.Visible = False
-        IdColumn.Visible = False
 
         Dim tValues As List(Of KeyValuePair(Of CommandRef.CmdDefPropName, String))
         tValues = CommandRef.CmdDefPropNames()
@@ -190,22 +189,22 @@ Friend Class PaletteEditorForm
 
 
             For Each kvp As KeyValuePair(Of CommandRef.CmdDefPropName, String) In tValues
-                Dim t1 = kvp.Key
-                Dim t1s = kvp.Value
+                Dim prop = kvp.Key
+                Dim propName = kvp.Value
 
                 ' Despite its name, showProperty = True means the column is left out. In the
                 ' full-row-select view, every property from ToolTipText upward except
                 ' Icon is hidden.
                 Dim showProperty As Boolean = False
                 If DataGrid.SelectionMode = DataGridViewSelectionMode.FullRowSelect Then
-                    If Not t1 = CommandRef.CmdDefPropName.Icon Then
-                        showProperty = t1 >= CommandRef.CmdDefPropName.ToolTipText
+                    If Not prop = CommandRef.CmdDefPropName.Icon Then
+                        showProperty = prop >= CommandRef.CmdDefPropName.ToolTipText
                     End If
                 End If
 
                 If showProperty = False Then
-                    NewCommandDefColumn(t1, Nothing, t1s)
-                    If t1 = CommandRef.CmdDefPropName.Name Then
+                    NewCommandDefColumn(prop, Nothing, propName)
+                    If prop = CommandRef.CmdDefPropName.Name Then
                         DataGrid.Columns(DataGrid.ColumnCount - 1).Frozen = True
                     End If
 
@@ -219,14 +218,14 @@ Friend Class PaletteEditorForm
                 Dim tPropLocked = toolCmdRef.Lock
 
                 For Each kvp As KeyValuePair(Of CommandRef.CmdDefPropName, String) In tValues
-                    Dim t0 As Integer = kvp.Key
-                    Dim t1s = kvp.Value
+                    Dim prop As Integer = kvp.Key
+                    Dim propName = kvp.Value
 
                     ' Lock is a bit mask of CmdDefPropName values. A property whose bit is set in
                     ' the tool palette ref gets no column here, so later column positions shift by
                     ' the number of locked properties.
-                    If Not (tPropLocked And t0) Then
-                        NewCommandDefColumn(t0, toolCmdRef.CommandDefOrg, t1s)
+                    If Not (tPropLocked And prop) Then
+                        NewCommandDefColumn(prop, toolCmdRef.CommandDefOrg, propName)
                     End If
                 Next
             Next
@@ -238,29 +237,29 @@ Friend Class PaletteEditorForm
 
     End Sub
 
-    Private Sub NewCommandDefColumn(ByVal t0 As CommandRef.CmdDefPropName,
+    Private Sub NewCommandDefColumn(ByVal prop As CommandRef.CmdDefPropName,
                                     ByVal cmdDef As CommandDef,
-                                   ByVal t1s As String)
+                                   ByVal propName As String)
 
         Dim aColumnHeaderText As String
         If cmdDef IsNot Nothing Then
-            aColumnHeaderText = cmdDef.Name & Str0 & t1s
+            aColumnHeaderText = cmdDef.Name & Str0 & propName
         Else
-            aColumnHeaderText = t1s
+            aColumnHeaderText = propName
         End If
 
         Dim tCol As DataGridViewColumn
-        If t0 = CommandRef.CmdDefPropName.Icon Then
-            ' Only the last Icon column is kept in btnInsertBrowse.
+        If prop = CommandRef.CmdDefPropName.Icon Then
+            ' Only the last Icon column is kept in iconColumn.
             ' HookSpreadSheetEvents styles it, so at least one such column must exist before that
             ' call.
-            btnInsertBrowse = New DataGridViewButtonColumn
-            tCol = btnInsertBrowse
+            iconColumn = New DataGridViewButtonColumn
+            tCol = iconColumn
         Else
             tCol = New DataGridViewColumn(New DataGridViewTextBoxCell)
 
-            If t0 = CommandRef.CmdDefPropName.Category Then
-                clMenuNameCol = tCol
+            If prop = CommandRef.CmdDefPropName.Category Then
+                categoryCol = tCol
             End If
 
         End If
@@ -287,9 +286,9 @@ Friend Class PaletteEditorForm
                 ' Tag format is the integer property value, optionally followed by STR3 and the
                 ' command def key. GetColumnProps parses this format, so both must change
                 ' together.
-                tCol.Tag = CInt(t0).ToString
+                tCol.Tag = CInt(prop).ToString
             Else
-                tCol.Tag = CInt(t0).ToString & STR3 & cmdDef.Key
+                tCol.Tag = CInt(prop).ToString & STR3 & cmdDef.Key
             End If
 
         End With
@@ -302,11 +301,11 @@ Friend Class PaletteEditorForm
                                                  FilterStatus()
                                              End Sub
             IdColumn.DefaultCellStyle = spreadSheet.cellstyleLocked
-            btnInsertBrowse.DefaultCellStyle = spreadSheet.cellstyleFilter
+            iconColumn.DefaultCellStyle = spreadSheet.cellstyleFilter
 
-            If clMenuNameCol IsNot Nothing Then
+            If categoryCol IsNot Nothing Then
                 Dim clMenuCol = New clsNameValues_Col(spreadSheet,
-                                                      clMenuNameCol,
+                                                      categoryCol,
                                                       PaletteDefs.Main.CommandCategories,
                                                       Nothing,
                                                       False)
@@ -469,8 +468,7 @@ Friend Class PaletteEditorForm
                            ByVal xCommandRef As CommandRef,
                            ByVal xCmdDefProp As CommandRef.CmdDefPropName)
 
-        Dim t1 As CommandRef.CmdDefPropName = xCmdDefProp
-        Select Case t1
+        Select Case xCmdDefProp
             Case CommandRef.CmdDefPropName.Name
                 tCel.Value = xCommandRef.Name
             Case CommandRef.CmdDefPropName.Description
@@ -568,7 +566,7 @@ Friend Class PaletteEditorForm
         MessageBoxX.Release("Done.")
     End Sub
 
-    Private Function GetCommandRefFromRow(ByVal tR As DataGridViewRow) As CommandRefList
+    Private Function GetCommandRefListFromRow(ByVal tR As DataGridViewRow) As CommandRefList
         If tR Is spreadSheet.filterrow OrElse tR.IsNewRow Then
             Return Nothing
         End If
@@ -612,7 +610,7 @@ Friend Class PaletteEditorForm
 
                     Dim cmdRefList As CommandRefList = Nothing
 
-                    cmdRefList = GetCommandRefFromRow(tR)
+                    cmdRefList = GetCommandRefListFromRow(tR)
                     newCmds.Add(cmdRefList)
                     UpdateCommandRefFromRow(cmdRefList, tR)
 
@@ -690,7 +688,7 @@ Friend Class PaletteEditorForm
 
                     ' In insert-rows mode a locked cell carries no value of its own. The property
                     ' is stored as Nothing, or as icon index -1 below.
-                    If mForcAllowAddRows AndAlso t3.ReadOnly Then
+                    If mAllowInsertRows AndAlso t3.ReadOnly Then
                         tRefCellValue = Nothing
                     End If
 
@@ -725,7 +723,7 @@ Friend Class PaletteEditorForm
                                 tRefCellValue1 = CInt(t3.Value)
                             Catch
                             End Try
-                            If mForcAllowAddRows AndAlso t3.ReadOnly Then
+                            If mAllowInsertRows AndAlso t3.ReadOnly Then
                                 tRefCellValue1 = -1
                             End If
                             tCmdRef.IconIndex = tRefCellValue1
@@ -863,7 +861,7 @@ Friend Class PaletteEditorForm
             If Not t2.OwningRow.IsNewRow Then
                 If Not t3.Value Is Nothing Then
                     Dim iconIndex As Integer
-                    Dim aImageCirckleArrow As Image
+                    Dim iconImage As Image
                     Try
                         If t3.Value = EmptyString Then
                             Exit Sub
@@ -880,13 +878,13 @@ Friend Class PaletteEditorForm
 
                     If iconIndex >= 0 Then
                         Try
-                            aImageCirckleArrow = CommandButtonIcons.GetIcon24(iconIndex)
+                            iconImage = CommandButtonIcons.GetIcon24(iconIndex)
 
                             e.Paint(e.CellBounds, DataGridViewPaintParts.All)
 
-                            e.Graphics.DrawImage(aImageCirckleArrow,
+                            e.Graphics.DrawImage(iconImage,
                                                  e.CellBounds.Left + 3,
-                                                 CInt(e.CellBounds.Top + (e.CellBounds.Height - aImageCirckleArrow.Height) / 2))
+                                                 CInt(e.CellBounds.Top + (e.CellBounds.Height - iconImage.Height) / 2))
 
                             e.Handled = True
                         Catch
@@ -1071,8 +1069,7 @@ Friend Class PaletteEditorForm
     End Sub
 
     Private Sub DataGrid_CellEndEdit(sender As Object, e As DataGridViewCellEventArgs) Handles DataGrid.CellEndEdit
-        Dim t2 As DataGridViewRow = DataGrid.Rows(e.RowIndex)
-        AutoFitRow(t2)
+        AutoFitRow(DataGrid.Rows(e.RowIndex))
 
     End Sub
 
@@ -1097,7 +1094,7 @@ Friend Class PaletteEditorForm
             Exit Sub
         End If
 
-        If mForcAllowAddRows Then
+        If mAllowInsertRows Then
             AddUpdateRows_UI()
             Exit Sub
         End If
@@ -1140,7 +1137,7 @@ Friend Class PaletteEditorForm
         'Lock or unlock the selected cells.
         Dim t1 As CommandRef.CmdDefPropName
 
-        If mForcAllowAddRows Then
+        If mAllowInsertRows Then
             For Each tCel As DataGridViewCell In DataGrid.SelectedCells
                 Dim commandDef As CommandDef = Nothing
                 Dim tCol As DataGridViewColumn = DataGrid.Columns(tCel.ColumnIndex)
@@ -1160,7 +1157,7 @@ Friend Class PaletteEditorForm
                             tCel.Style = spreadSheet.cellstyleLocked
                         End If
 
-                        Dim tRefList As CommandRefList = GetCommandRefFromRow(tRw)
+                        Dim tRefList As CommandRefList = GetCommandRefListFromRow(tRw)
                         If tRefList IsNot Nothing Then
                             Dim tCmdRef As CommandRef = tRefList.mRefs.Item(0)
                             commandDef = tCmdRef.CommandDefOrg
@@ -1191,7 +1188,7 @@ Friend Class PaletteEditorForm
         For Each tR As DataGridViewRow In DataGrid.Rows
             If tR IsNot spreadSheet.filterrow Then
                 If Not tR.IsNewRow Then
-                    Dim tCmdRef As CommandRef = GetCommandRefFromRow(tR).mRefs.Item(0)
+                    Dim tCmdRef As CommandRef = GetCommandRefListFromRow(tR).mRefs.Item(0)
                     tCmdDef = tCmdRef.CommandDefOrg
                     If missingCommandDefs.Contains(tCmdDef) Then
                         deleteRows.Add(tR)
@@ -1207,7 +1204,7 @@ Friend Class PaletteEditorForm
     End Sub
 
     Private Sub GetCategoryColumns(ByRef categoryColumn As DataGridViewColumn,
-                                   ByRef jumbToPaletteColumn As DataGridViewColumn)
+                                   ByRef jumpToPaletteColumn As DataGridViewColumn)
         Dim t1 As CommandRef.CmdDefPropName
 
         For Each col As DataGridViewColumn In DataGrid.Columns
@@ -1218,7 +1215,7 @@ Friend Class PaletteEditorForm
                 categoryColumn = col
 
             ElseIf t1 = CommandRef.CmdDefPropName.JumpToPalette Then
-                jumbToPaletteColumn = col
+                jumpToPaletteColumn = col
             End If
         Next col
     End Sub
@@ -1271,7 +1268,7 @@ Friend Class PaletteEditorForm
     Private Function GetCommandRef(ByVal tCurRow As DataGridViewRow, Optional ByVal xUpdate As Boolean = True) As CommandRef
         If toolPaletteCmdRefsList Is Nothing Then
             Dim tCmdsRef As CommandRefList = Nothing
-            tCmdsRef = GetCommandRefFromRow(tCurRow)
+            tCmdsRef = GetCommandRefListFromRow(tCurRow)
             If xUpdate Then UpdateCommandRefFromRow(tCmdsRef, tCurRow)
             Return tCmdsRef.mRefs.Item(0)
         End If
