@@ -6,7 +6,7 @@ Imports Toolbox
 Imports CyroLio.ElvatiaToolPalette
 
 ''' <summary>
-''' The core part's jobs (issue 3), through its own code. One class, so that they run one after
+''' The core part's jobs, through its own code. One class, so that they run one after
 ''' another: Main1, PaletteDefs.Main, CommandButtonIcons and MessageBoxX are shared.
 ''' </summary>
 Public Class CoreTests
