@@ -124,13 +124,13 @@ Public Class Categories
 	End Sub
 
 
-	Public Function ToSerializableData() As _Catergories
-		Return New _Catergories(Me)
+	Public Function ToSerializableData() As _Categories
+		Return New _Categories(Me)
 	End Function
-	Public Sub New(ByVal Data As _Catergories)
+	Public Sub New(ByVal Data As _Categories)
 		FromSerializableData(Data)
 	End Sub
-	Public Sub FromSerializableData(ByVal Data As _Catergories)
+	Public Sub FromSerializableData(ByVal Data As _Categories)
 		Me.Clear()
 		' Maps an owner name to its single tag, so one named owner keeps one tag across all
 		' categories. Until ApplyToObjectsCollection runs, these tags have the name string as

@@ -940,8 +940,8 @@ Namespace ElvatiaToolPalette
             <Newtonsoft.Json.JsonProperty("cats")>
             Public Property CategoryNames As New List(Of String)
             Public Property groups As New List(Of String)
-            Public Property commandCat As Toolbox._Catergories
-            Public Property paletteCat As Toolbox._Catergories
+            Public Property commandCat As Toolbox._Categories
+            Public Property paletteCat As Toolbox._Categories
 #End Region
 
 #Region "Save versions PalDefs to Palettes"

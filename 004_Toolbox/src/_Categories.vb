@@ -2,10 +2,10 @@
 ''' The JSON form of a Categories: each category's name, description and the keys of the objects
 ''' in it (an object's Key, as ApplyToObjectsCollection finds it again).
 ''' </summary>
-Public Class _Catergories
-    Public Collection As New List(Of _CatergoryItem)
+Public Class _Categories
+    Public Collection As New List(Of _CategoryItem)
 
-    Public Class _CatergoryItem
+    Public Class _CategoryItem
         Public mName As String
         Public mDesc As String
         Public mObjects As New List(Of String)
@@ -16,7 +16,7 @@ Public Class _Catergories
 
     Public Sub New(ByVal c As Categories)
         For Each key In c.Keys
-            Dim item As New _CatergoryItem With {.mName = c(key), .mDesc = c.Description(key)}
+            Dim item As New _CategoryItem With {.mName = c(key), .mDesc = c.Description(key)}
             For Each tag In c.Objects(key)
                 Dim owner As Object = tag.Owner
                 item.mObjects.Add(If(TypeOf owner Is String, CStr(owner), CStr(owner.Key)))
