@@ -1,13 +1,12 @@
 ''' <summary>
 ''' Texts of the library. str_Category and str_Default are image keys of frmEditCategoriesTree's
-''' ImageList; str_EditCategories is the empty text that its callers compare with.
+''' ImageList.
 ''' </summary>
 Public Module Loc
     Public Const cEmpty As String = ""
     Public Const str_Category As String = "Category"
     Public Const str_Default As String = "Default"
-    Public Const str_EditCategories As String = ""
-    Public Const str_Space6 As String = " ("
+    Public Const str_OpeningBracket As String = " ("
     Public Const str_ClosingBracket As String = ")"
     Public Const str_CategoryExists As String = "A category of that name exists already."
     Public Const str_EditCategoryName As String = "Edit category name"

@@ -40,16 +40,16 @@ Public Class frmEditCategoriesTree
 
         'Show the use the categories tree form
         Me.Owner = ParentForm
-        If Title <> Loc.str_EditCategories Then Me.Text = Title
+        If Title <> Loc.cEmpty Then Me.Text = Title
         mCollection = ObjectsCollection
         mCategories = Categories
         ' All edits go to the clone. mCategories is only rewritten from the tree in SetupCat on
         ' OK, so Cancel leaves the caller's categories untouched.
         mCategoriesClone = Categories.Clone
 
-        If ObjectTypeName <> Loc.str_EditCategories Then
-            Label1.Text = mCollection.Count.ToString & Loc.str_Space6 & ObjectTypeName & Loc.str_ClosingBracket
-            Label2.Text = mCategoriesClone.Count.ToString & Loc.str_Space6 & CategoryTypeName & Loc.str_ClosingBracket
+        If ObjectTypeName <> Loc.cEmpty Then
+            Label1.Text = mCollection.Count.ToString & Loc.str_OpeningBracket & ObjectTypeName & Loc.str_ClosingBracket
+            Label2.Text = mCategoriesClone.Count.ToString & Loc.str_OpeningBracket & CategoryTypeName & Loc.str_ClosingBracket
         End If
 
         SetupTreeViews()
@@ -339,7 +339,7 @@ Public Class frmEditCategoriesTree
                 Dim I As Integer = N.Tag
                 Dim D As String = N.Text
                 Dim Result As String = InputBox(Loc.str_PleaseEnterNewCategoryName, Loc.str_EditCategoryName, D)
-                If Result <> Loc.str_EditCategories Then
+                If Result <> Loc.cEmpty Then
                     Try
                         ' The tree text changes only after the clone accepted the name, so a
                         ' rejected name leaves both unchanged.
