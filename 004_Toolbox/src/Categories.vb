@@ -11,7 +11,7 @@ Public Class Categories
 #End Region
 
 
-	Dim mList0 As New Dictionary(Of Integer, String)
+	Dim mNames As New Dictionary(Of Integer, String)
 	Dim mDesc As New Dictionary(Of Integer, String)
 	Dim mObjects As New Dictionary(Of Integer, List(Of CategoriesTag))
 	Dim frozen As Boolean
@@ -26,7 +26,7 @@ Public Class Categories
 	Property Title As String
 
 	Public Sub Clear()
-		mList0.Clear()
+		mNames.Clear()
 		mDesc.Clear()
 		mObjects.Clear()
 	End Sub
@@ -48,7 +48,7 @@ Public Class Categories
 	Friend Sub CloneAdd(ByVal name As String, ByVal desc As String, ByVal key As Integer, ByVal objs As List(Of CategoriesTag), cloneTags As Dictionary(Of CategoriesTag, CategoriesTag))
 		' Name and tag list must exist before nobj.Add, which ignores keys missing from the parent
 		' and then looks up mObjects(key).
-		Me.mList0(key) = name
+		Me.mNames(key) = name
 		Me.mDesc(key) = desc
 		Dim nObjs As New List(Of CategoriesTag)
 		Me.mObjects(key) = nObjs
@@ -75,7 +75,7 @@ Public Class Categories
 			GetCategoriesTag(old.Owner).Clear()
 		Next
 		Dim removeKS As New List(Of Integer)
-		For Each k In mList0.Keys
+		For Each k In mNames.Keys
 			If Not myClone.Keys.Contains(k) Then
 				removeKS.Add(k)
 			End If
@@ -183,7 +183,7 @@ Public Class Categories
 			Next
 		Else
 			Dim hastags As New Dictionary(Of String, CategoriesTag)
-			For Each vk In mList0.Keys
+			For Each vk In mNames.Keys
 				Dim tags = Me.mObjects(vk)
 				Dim defTags As New List(Of CategoriesTag)
 				For Each tagn In tags
@@ -273,8 +273,8 @@ Public Class Categories
 		' growing.
 		Do
 			id += 1
-		Loop While mList0.ContainsKey(id)
-		mList0.Add(id, newName)
+		Loop While mNames.ContainsKey(id)
+		mNames.Add(id, newName)
 		mDesc.Add(id, StringTable.GetString00())
 		mObjects.Add(id, New List(Of CategoriesTag))
 		Return id
@@ -283,14 +283,14 @@ Public Class Categories
 	Public Function Has(ByVal name As String) As Integer
 		' Names are matched case-insensitively by linear scan. Returns 0 when absent.
 		name = name.ToLower
-		For Each key In mList0.Keys
-			Dim value = mList0(key)
+		For Each key In mNames.Keys
+			Dim value = mNames(key)
 			If name = value.ToLower Then Return key
 		Next
 		Return 0
 	End Function
 	Public Function Remove(ByVal key As Integer) As Boolean
-		If mList0.ContainsKey(key) Then
+		If mNames.ContainsKey(key) Then
 			Dim ls = mObjects(key)
 			For Each pv As CategoriesTag In ls
 				' Edits pv.Keys directly because pv.Remove would call NamesValue_Remove and alter
@@ -300,7 +300,7 @@ Public Class Categories
 				End If
 			Next
 			mObjects.Remove(key)
-			mList0.Remove(key)
+			mNames.Remove(key)
 			mDesc.Remove(key)
 			If Not frozen AndAlso EnableModifyEvent Then
 				' Tags treat this value as "category removed" and drop the key in ParentModify.
@@ -323,7 +323,7 @@ Public Class Categories
 	Public ReadOnly Property Keys As List(Of Integer)
 		Get
 			Dim lst As New List(Of Integer)
-			For Each k In mList0.Keys
+			For Each k In mNames.Keys
 				lst.Add(k)
 			Next
 			Return lst
@@ -331,22 +331,22 @@ Public Class Categories
 	End Property
 	Public ReadOnly Property Count() As Integer
 		Get
-			Return mList0.Count
+			Return mNames.Count
 		End Get
 	End Property
 	Default Public Property Value(key As Integer) As String
 		Get
-			Return mList0(key)
+			Return mNames(key)
 		End Get
 		Set(ByVal newValue As String)
-			If mList0.ContainsKey(key) Then
+			If mNames.ContainsKey(key) Then
 				If newValue = Nothing Then newValue = StringTable.GetString00()
 				newValue = newValue.Trim
 				If newValue = StringTable.GetString00() Then Throw New Exception(StringTable.GetString09())
 				' A rename that only changes letter case is allowed. Otherwise the new name must
 				' be unused.
 				If Me(key).ToLower = newValue.ToLower OrElse Has(newValue) = 0 Then
-					mList0(key) = newValue
+					mNames(key) = newValue
 					If Not frozen AndAlso EnableModifyEvent Then
 						RaiseEvent Modify(key, newValue)
 					End If
@@ -379,7 +379,7 @@ Public Class Categories
 	End Property
 	Public Function Values() As List(Of String)
 		Dim vls As New List(Of String)
-		For Each vl In mList0.Values
+		For Each vl In mNames.Values
 			vls.Add(vl)
 		Next
 		Return vls
