@@ -491,11 +491,9 @@ Public Class CategoriesTag
 	Property Value As String
 		Get
 			Dim ret As String = StringTable.GetString00()
-			Dim gkeys As New List(Of Integer)
 			For Each k In Me.Keys
 				Try
 					ret += Me.Parent(k) & StringTable.GetString13()
-					gkeys.Add(k)
 				Catch ex As Exception
 
 				End Try

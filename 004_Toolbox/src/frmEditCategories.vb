@@ -13,7 +13,7 @@ Friend Class frmEditCategories
         End If
         ' Example: grid 520, name 200, checkbox 50, margin 30 and DescX hidden give a description
         ' width of 240. It never drops below 100.
-        Me.dcolDesc.Width = Math.Max(100, CInt(Me.DataGridView1.Width - Me.dcolName.Width - Me.dcolCheckbox.Width - 30 - DX))
+        Me.dcolDesc.Width = Math.Max(100, Me.DataGridView1.Width - Me.dcolName.Width - Me.dcolCheckbox.Width - 30 - DX)
     End Sub
     Public Function Edit(cloneNamesValue As CategoriesTag, Title As String, _
         Optional ByVal EnableAddorDelete As Boolean = False, _
@@ -157,8 +157,7 @@ Friend Class frmEditCategories
     Private freeze As Boolean = False
     Private Sub cmdAdd_Click(sender As System.Object, e As System.EventArgs) Handles cmdAdd.Click
 
-        Dim key As Double = mNames.Add  'add item into names collection list
-        Dim name As String = mNames(CInt(key))
+        Dim key As Integer = mNames.Add  'add item into names collection list
         Dim lvitem As DataGridViewRow = Nothing
         Try
             ' With no selection this throws, lvitem stays Nothing, and the row is appended at the
@@ -182,7 +181,7 @@ Friend Class frmEditCategories
                 lvitem = Me.DataGridView1.Rows(lvitem.Index + 1)
             End If
 
-            Call settorow(lvitem, CInt(key))
+            Call settorow(lvitem, key)
             Me.DataGridView1.ClearSelection()
             If Not lvitem.Displayed Then
                 Me.DataGridView1.FirstDisplayedCell = lvitem.Cells(Me.dcolName.Index)
