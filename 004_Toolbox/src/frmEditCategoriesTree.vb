@@ -307,10 +307,10 @@ Public Class frmEditCategoriesTree
     End Sub
 
 #Region " ToolBar Button Code"
-    Private Sub policy_GotFocus(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles TreeView1.GotFocus, _
+    Private Sub TreeView_GotFocus(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles TreeView1.GotFocus, _
                                                                                                     TreeView2.GotFocus
         mActiveTreeView = DirectCast(eventSender, TreeView)
-        'enable buttons if and only if policy was selected last
+        'enable buttons if and only if TreeView2 was selected last
         If AddCommand.Visible Then
             ' Add, Delete and Edit work only while TreeView2 has focus, and the call below then
             ' narrows Edit to category nodes. In NoEdit mode the buttons are hidden and all of
