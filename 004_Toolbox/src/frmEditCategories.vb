@@ -6,7 +6,7 @@ Friend Class frmEditCategories
     Private mNames As Categories
     Private mNamesValue As CategoriesTag
 
-    Private Sub frmNamesEditor_Resize(sender As Object, e As EventArgs) Handles Me.Resize
+    Private Sub frmEditCategories_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         Dim DX As Integer = 0
         If Me.dcolDescX.Visible Then
             DX = Me.dcolDescX.Width
@@ -60,7 +60,7 @@ Friend Class frmEditCategories
                 End If
             Next
         End If
-        Call frmNamesEditor_Resize(Nothing, Nothing)
+        Call frmEditCategories_Resize(Nothing, Nothing)
 
         freeze = False
         Return Me.ShowDialog
